@@ -33,7 +33,7 @@ Partial Public Class FrmMain
 
                 ' If no station matches the chosen name, mMachineCenter keeps its previous value.
                 For Each station As MachineCenter In _machineCenters
-                    If station.MachineCenter = cbMachineCenters.SelectedItem.ToString Then
+                    If station.MachineCode = cbMachineCenters.SelectedItem.ToString Then
 
                         mMachineCenter = station
 
@@ -400,7 +400,7 @@ Partial Public Class FrmMain
 
                     ' Only machine centers B42 and B43 require a piece count. Zero, a cancelled
                     ' dialog or an exception aborts without adding a tile.
-                    If mMachineCenter.MachineCenter = "B42" Or mMachineCenter.MachineCenter = "B43" Then
+                    If mMachineCenter.MachineCode = "B42" Or mMachineCenter.MachineCode = "B43" Then
 
                         Try
                             Using pcsForm As New FrmEnterPcs()
@@ -432,8 +432,8 @@ Partial Public Class FrmMain
                     ' ticket's label number.
                     VelvalinTicket.LabelNum = ""
 
-                    VelvalinTicket.MachineCenter = mMachineCenter.MachineCenter
-                    VelvalinTicket.WorkCenter = mMachineCenter.MachineCenter
+                    VelvalinTicket.MachineCenter = mMachineCenter.MachineCode
+                    VelvalinTicket.WorkCenter = mMachineCenter.MachineCode
 
                     ' Only LF, TOTAL_LF and BF output units add a tile, with the remaining amount
                     ' written to the field that matches the unit.

@@ -189,7 +189,7 @@ Partial Public Class FrmMain
                             _quantities.Add(umitem.UMCost)
                             TotalInput -= updateAmt
                         End If
-                        If mMachineCenter.MachineCenter = "SLOT BR" Or mMachineCenter.MachineCenter = "SLOT CE" Then
+                        If mMachineCenter.MachineCode = "SLOT BR" Or mMachineCenter.MachineCode = "SLOT CE" Then
                             MaterialAmtLeft -= updateAmt
                         Else
                             MaterialAmtLeft -= updateAmt
@@ -365,7 +365,7 @@ Partial Public Class FrmMain
                     ' A blank first entry allows no output process to be chosen.
                     cbOutputProcess.Items.Add("")
                     For Each center In machineCenterResponse.MachineCenterList
-                        cbOutputProcess.Items.Add(center.MachineCenter)
+                        cbOutputProcess.Items.Add(center.MachineCode)
                     Next
                 End If
             End If

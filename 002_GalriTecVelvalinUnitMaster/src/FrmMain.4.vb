@@ -103,13 +103,13 @@ Partial Public Class FrmMain
                 If App.Configuration.MachineCenter = "" Then
                     Dim xyz As New Random
                     Dim choice As Integer = xyz.Next(0, _machineCenters.Count - 1)
-                    App.Configuration.MachineCenter = _machineCenters(choice).MachineCenter
+                    App.Configuration.MachineCenter = _machineCenters(choice).MachineCode
                     App.Configuration.Write()
                 End If
                 ' If the configured center is not in the list, mMachineCenter keeps whatever value
                 ' it already had.
                 For Each machine As MachineCenter In _machineCenters
-                    If machine.MachineCenter = App.Configuration.MachineCenter Then
+                    If machine.MachineCode = App.Configuration.MachineCenter Then
                         mMachineCenter = machine
                         Exit For
                     End If
@@ -154,14 +154,14 @@ Partial Public Class FrmMain
 
             If autoAssign = True Then
                 Dim tempRun As New ProductionRunMaster
-                ' With no earlier runs the new run is named "FIRST". Otherwise every digit in the
+                ' With no earlier runs the new run is named "RUN 1". Otherwise every digit in the
                 ' latest run's name is kept and one is added, e.g. "RUN 41" becomes "RUN 42".
                 If resp.ProductionRunList Is Nothing OrElse
                             resp.ProductionRunList.Count = 0 Then
 
                     'This is the first run
                     tempRun = New ProductionRunMaster With {
-                                .ProdRun = "FIRST",
+                                .ProdRun = "RUN 1",
                                 .MachineID = App.Configuration.MachineID,
                                 .MachineCenter = App.Configuration.MachineCenter,
                                 .StationName = "",

@@ -126,7 +126,7 @@ Partial Public Class FrmMain
                             ' LF 144 becomes 144. Any other stored value is kept.
                             If useLF Then
                                 If unit.UnusedMaterialAmt <> CDbl(ticketLog.TicketResponse.LF) Then
-                                    If unit.UnusedMaterialAmt = CDbl(ticketLog.TicketResponse.BF) AndAlso (mMachineCenter.MachineCenter <> AppStrings.StringLookup.GetString(4780) And mMachineCenter.MachineCenter <> AppStrings.StringLookup.GetString(4788)) Then
+                                    If unit.UnusedMaterialAmt = CDbl(ticketLog.TicketResponse.BF) AndAlso (mMachineCenter.MachineCode <> AppStrings.StringLookup.GetString(4780) And mMachineCenter.MachineCode <> AppStrings.StringLookup.GetString(4788)) Then
                                         unit.UnusedMaterialAmt = CInt(ticketLog.TicketResponse.LF)
                                     End If
                                 Else
@@ -156,7 +156,7 @@ Partial Public Class FrmMain
                             Else
                                 TotalInput += unit.UnusedMaterialAmt
                             End If
-                            If ticketLog.TicketResponse IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(ticketLog.TicketResponse.Ply) AndAlso (mMachineCenter.MachineCenter <> AppStrings.StringLookup.GetString(4780) And mMachineCenter.MachineCenter <> AppStrings.StringLookup.GetString(4788)) Then
+                            If ticketLog.TicketResponse IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(ticketLog.TicketResponse.Ply) AndAlso (mMachineCenter.MachineCode <> AppStrings.StringLookup.GetString(4780) And mMachineCenter.MachineCode <> AppStrings.StringLookup.GetString(4788)) Then
                                 ' Ply is the number before the first lookup 6244 separator. If the
                                 ' separator is absent, Substring throws and the outer Catch leaves
                                 ' the unit unregistered. CInt rounds the quotient, so 100 / 3
@@ -197,7 +197,7 @@ Partial Public Class FrmMain
                                         ' Extended cost is UnitCost times the entered amount, for
                                         ' example 0.85 × 200 = 170. A non-numeric amount throws
                                         ' here and is caught before anything is inserted.
-                                        Dim newUnit As New RenleTro.Velvalin.Core.UnitMaster(_productionRun.ProdRun, CLng(unitNumber), CLng(unitNumber), sageUnit.UnitCost, CDec(CDbl(sageUnit.UnitCost) * CDbl(amount)), "", CInt(amount), mMachineCenter.InputQuantityUnit, sageUnit.ItemCode, 0, mMachineCenter.MachineCenter, sageUnit.VendorNo, sageUnit.PurchaseOrderNo)
+                                        Dim newUnit As New RenleTro.Velvalin.Core.UnitMaster(_productionRun.ProdRun, CLng(unitNumber), CLng(unitNumber), sageUnit.UnitCost, CDec(CDbl(sageUnit.UnitCost) * CDbl(amount)), "", CInt(amount), mMachineCenter.InputQuantityUnit, sageUnit.ItemCode, 0, mMachineCenter.MachineCode, sageUnit.VendorNo, sageUnit.PurchaseOrderNo)
                                         ' The local list and both totals are updated only after
                                         ' the insert succeeds.
                                         If _coreClient.UnitMaster_Insert(newUnit, insertResponse) Then
@@ -242,7 +242,7 @@ Partial Public Class FrmMain
                     ' Ply multiplies LF only for machine centers lookup 4780 and 4788, the same
                     ' centers that RegisterUnitMaterial excludes from ply division. For example,
                     ' LF 40 with ply 3 shows 120.
-                    If Not String.IsNullOrWhiteSpace(ticketLog.TicketResponse.Ply) AndAlso (mMachineCenter.MachineCenter = AppStrings.StringLookup.GetString(4780) Or mMachineCenter.MachineCenter = AppStrings.StringLookup.GetString(4788)) Then
+                    If Not String.IsNullOrWhiteSpace(ticketLog.TicketResponse.Ply) AndAlso (mMachineCenter.MachineCode = AppStrings.StringLookup.GetString(4780) Or mMachineCenter.MachineCode = AppStrings.StringLookup.GetString(4788)) Then
                         Dim ply As Integer = CInt(ticketLog.TicketResponse.Ply.Substring(0, ticketLog.TicketResponse.Ply.IndexOf(AppStrings.StringLookup.GetString(6244))))
                         ' This overwrites LF on the response object itself, so anything later
                         ' reading this ticket sees the multiplied value.
@@ -269,7 +269,7 @@ Partial Public Class FrmMain
                     If mMachineCenter.OutputQuantityUnit = AppStrings.StringLookup.GetString(3948) Then
                         AddOutboundTile(ticketLog.TicketResponse.LF & AppStrings.StringLookup.GetString(3958), ticketLog.TicketResponse, True)
                     ElseIf mMachineCenter.OutputQuantityUnit = AppStrings.StringLookup.GetString(6184) Then
-                        If Not String.IsNullOrWhiteSpace(ticketLog.TicketResponse.Ply) AndAlso (mMachineCenter.MachineCenter = AppStrings.StringLookup.GetString(4780) Or mMachineCenter.MachineCenter = AppStrings.StringLookup.GetString(4788)) Then
+                        If Not String.IsNullOrWhiteSpace(ticketLog.TicketResponse.Ply) AndAlso (mMachineCenter.MachineCode = AppStrings.StringLookup.GetString(4780) Or mMachineCenter.MachineCode = AppStrings.StringLookup.GetString(4788)) Then
                             Dim ply As Integer = CInt(ticketLog.TicketResponse.Ply.Substring(0, ticketLog.TicketResponse.Ply.IndexOf(AppStrings.StringLookup.GetString(6244))))
                             ticketLog.TicketResponse.LF = CStr(CDbl(ticketLog.TicketResponse.LF) * ply)
                         End If

@@ -115,7 +115,7 @@ Partial Public Class FrmMain
             found = False
             ' The loop does not exit on a match, so if several centers match, the last one wins.
             For Each center As RenleTro.Velvalin.Core.MachineCenter In _machineCenters
-                If center.MachineCenter = App.Configuration.MachineCenter Then
+                If center.MachineCode = App.Configuration.MachineCenter Then
                     found = True
                     mMachineCenter = center
                 End If

@@ -243,7 +243,7 @@ Partial Public Class FrmMain
 
                             ' UM2 is the cost record for the new label. It is kept so that, for IB
                             ' items, its cost can be recomputed after consumption.
-                            Dim UM2 As New RenleTro.Velvalin.Core.UnitMaster(_productionRun.ProdRun, el.LabelNum, el.LabelNum, CostPerUnit, TotalLegacyCost, "", TotalMaterial, mMachineCenter.InputQuantityUnit, el.ItemCode, 0, mMachineCenter.MachineCenter, Vendor, PONumber)
+                            Dim UM2 As New RenleTro.Velvalin.Core.UnitMaster(_productionRun.ProdRun, el.LabelNum, el.LabelNum, CostPerUnit, TotalLegacyCost, "", TotalMaterial, mMachineCenter.InputQuantityUnit, el.ItemCode, 0, mMachineCenter.MachineCode, Vendor, PONumber)
 
                             Dim res As CoreResponse
 
@@ -268,7 +268,7 @@ Partial Public Class FrmMain
                             Dim tempLabelNum As Integer = ExtractNumber(mainTitle)
                             For Each Fg In _unitMasters
                                 If Fg.UnusedMaterialAmt > 0 Then
-                                    Dim uMaster As New RenleTro.Velvalin.Core.UnitMaster(_productionRun.ProdRun, Fg.InboundUnit, el.LabelNum, Nothing, Nothing, "", Nothing, mMachineCenter.InputQuantityUnit, "", Nothing, mMachineCenter.MachineCenter, "", "")
+                                    Dim uMaster As New RenleTro.Velvalin.Core.UnitMaster(_productionRun.ProdRun, Fg.InboundUnit, el.LabelNum, Nothing, Nothing, "", Nothing, mMachineCenter.InputQuantityUnit, "", Nothing, mMachineCenter.MachineCode, "", "")
                                     If _coreClient.UnitMaster_Insert(uMaster, res) Then
                                         If Not res.IsError Then
 

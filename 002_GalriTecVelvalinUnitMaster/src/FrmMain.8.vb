@@ -189,7 +189,7 @@ Partial Public Class FrmMain
         End If
         ' The total is rebuilt from zero on every call.
         TotalInput = 0
-        For Each paddle As UnitMaster In _unitMasters
+        For Each paddle As RenleTro.Velvalin.Core.UnitMaster In _unitMasters
             Dim ticket As CoreTicketLogResponse
             ' The label is tried as stored, then left-padded to 6 and to 5 characters; the first
             ' hit wins. For "123" the lookups are "123", "000123", "00123". PadLeft leaves longer
@@ -199,9 +199,9 @@ Partial Public Class FrmMain
                 ' VB's And binds tighter than Or, so this reads as: input unit is BF, or one of
                 ' the two named centers with BF material. Or does not short-circuit, so every
                 ' comparison runs.
-                If mMachineCenter.InputQuantityUnit = "BF" Or (mMachineCenter.MachineCenter = "Shear Line" Or mMachineCenter.MachineCenter = "Thursday Saw Charlie") And paddle.MaterialUM = "BF" Then
+                If mMachineCenter.InputQuantityUnit = "BF" Or (mMachineCenter.MachineCode = "Shear Line" Or mMachineCenter.MachineCode = "Thursday Saw Charlie") And paddle.MaterialUM = "BF" Then
                     TotalInput += CType(ticket.TicketResponse.BF, Double)
-                ElseIf Not String.IsNullOrWhiteSpace(ticket.TicketResponse.Ply) AndAlso (mMachineCenter.MachineCenter = "Shear Line" Or mMachineCenter.MachineCenter = "Thursday Saw Charlie") Then
+                ElseIf Not String.IsNullOrWhiteSpace(ticket.TicketResponse.Ply) AndAlso (mMachineCenter.MachineCode = "Shear Line" Or mMachineCenter.MachineCode = "Thursday Saw Charlie") Then
                     ' Ply is read up to the first "P" and converted to Integer, e.g. "3P" with LF
                     ' 100 adds 300. A Ply without "P" makes IndexOf return -1 and Substring throw,
                     ' and this method catches nothing.
@@ -211,18 +211,18 @@ Partial Public Class FrmMain
                     TotalInput += CType(ticket.TicketResponse.LF, Double)
                 End If
             ElseIf _coreClient.TicketLog_GetByLabelNum(paddle.InboundUnit.PadLeft(6, "0"c), ticket) AndAlso ticket.TicketResponse IsNot Nothing Then
-                If mMachineCenter.InputQuantityUnit = "BF" Or (mMachineCenter.MachineCenter = "Shear Line" Or mMachineCenter.MachineCenter = "Thursday Saw Charlie") And paddle.MaterialUM = "BF" Then
+                If mMachineCenter.InputQuantityUnit = "BF" Or (mMachineCenter.MachineCode = "Shear Line" Or mMachineCenter.MachineCode = "Thursday Saw Charlie") And paddle.MaterialUM = "BF" Then
                     TotalInput += CType(ticket.TicketResponse.BF, Double)
-                ElseIf Not String.IsNullOrWhiteSpace(ticket.TicketResponse.Ply) AndAlso (mMachineCenter.MachineCenter = "Shear Line" Or mMachineCenter.MachineCenter = "Thursday Saw Charlie") Then
+                ElseIf Not String.IsNullOrWhiteSpace(ticket.TicketResponse.Ply) AndAlso (mMachineCenter.MachineCode = "Shear Line" Or mMachineCenter.MachineCode = "Thursday Saw Charlie") Then
                     Dim ply As Integer = ticket.TicketResponse.Ply.Substring(0, ticket.TicketResponse.Ply.IndexOf("P")) 'Have to convert to int or end up with a very large number 
                     TotalInput += (CType(ticket.TicketResponse.LF, Double) * ply)
                 Else
                     TotalInput += CType(ticket.TicketResponse.LF, Double)
                 End If
             ElseIf _coreClient.TicketLog_GetByLabelNum(paddle.InboundUnit.PadLeft(5, "0"c), ticket) AndAlso ticket.TicketResponse IsNot Nothing Then
-                If mMachineCenter.InputQuantityUnit = "BF" Or (mMachineCenter.MachineCenter = "Shear Line" Or mMachineCenter.MachineCenter = "Thursday Saw Charlie") And paddle.MaterialUM = "BF" Then
+                If mMachineCenter.InputQuantityUnit = "BF" Or (mMachineCenter.MachineCode = "Shear Line" Or mMachineCenter.MachineCode = "Thursday Saw Charlie") And paddle.MaterialUM = "BF" Then
                     TotalInput += CType(ticket.TicketResponse.BF, Double)
-                ElseIf Not String.IsNullOrWhiteSpace(ticket.TicketResponse.Ply) AndAlso (mMachineCenter.MachineCenter = "Shear Line" Or mMachineCenter.MachineCenter = "Thursday Saw Charlie") Then
+                ElseIf Not String.IsNullOrWhiteSpace(ticket.TicketResponse.Ply) AndAlso (mMachineCenter.MachineCode = "Shear Line" Or mMachineCenter.MachineCode = "Thursday Saw Charlie") Then
                     Dim ply As Integer = ticket.TicketResponse.Ply.Substring(0, ticket.TicketResponse.Ply.IndexOf("P")) 'Have to convert to int or end up with a very large number 
                     TotalInput += (CType(ticket.TicketResponse.LF, Double) * ply)
                 Else
@@ -243,9 +243,6 @@ Partial Public Class FrmMain
 
         'Need to minus the outbounds
         For Each outbound As TileItem In Me.tgOutbound.Items
-            ' Element 1 text must contain "P" or Substring throws; element 0 holds the label
-            ' number looked up below.
-            Dim um As String = outbound.Elements(1).Text.Substring(0, outbound.Elements(1).Text.IndexOf("P"))
             Dim l As String = outbound.Elements(0).Text
             Dim tl As CoreTicketLogResponse
             If Me._coreClient.TicketLog_GetByLabelNum(l, tl) AndAlso tl.TicketResponse IsNot Nothing Then

@@ -110,7 +110,7 @@ Partial Public Class FrmMain
         Dim TempOutboundUnits As String
         Try
             ' Nothing is recalculated or saved unless the user answers Yes.
-            If DialogResult.Yes = BigMessageBox.Show($"Warning, about to close out the Production Run {_productionRun.ProdRun} on the Machine Center {mMachineCenter.MachineCenter}.", "Close Out Production Run", MessageBoxButtons.YesNo, MessageBoxIcon.None, MessageBoxDefaultButton.Button1) Then
+            If DialogResult.Yes = BigMessageBox.Show($"Warning, about to close out the Production Run {_productionRun.ProdRun} on the Machine Center {mMachineCenter.MachineCode}.", "Close Out Production Run", MessageBoxButtons.YesNo, MessageBoxIcon.None, MessageBoxDefaultButton.Button1) Then
 
                 'First - Recalculate the Total Input Material
                 CalculateTotalInput()
@@ -357,9 +357,9 @@ Partial Public Class FrmMain
                         ActivityLogger.Log("Authenticated to CoreService")
                     End If
 
-                    ' Only the Init state moves on. Later re-authentications leave the current
+                    ' Only the Startup state moves on. Later re-authentications leave the current
                     ' state alone.
-                    If (CurrentState = SysState.Init) Then
+                    If (CurrentState = SysState.Startup) Then
                         SetState(SysState.WaitingForProductionRun)
                     End If
 

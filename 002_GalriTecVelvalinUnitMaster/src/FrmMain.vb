@@ -43,11 +43,9 @@ Partial Public Class FrmMain
     Friend WithEvents _menuContextStrip As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents _mellelioPictureBox As System.Windows.Forms.PictureBox
     Friend WithEvents _lastTagInfoLabel As Label
-    Friend WithEvents _pictureBox2 As PictureBox
     Friend WithEvents _printerStatusLabel As Label
     Friend WithEvents _barcodeStatusLabel As Label
     Friend WithEvents _menuButton As Button
-    Friend WithEvents _pictureBox1 As PictureBox
     Friend WithEvents _inboundUnitsLabel As Label
     Friend WithEvents _prevScanUnitLabel As Label
     Friend WithEvents _createOutboundButton As Button
@@ -55,16 +53,13 @@ Partial Public Class FrmMain
     Friend WithEvents _endProdRunButton As Button
     Friend WithEvents _mainTabControl As DevExpress.XtraTab.XtraTabControl
     Friend WithEvents _summaryTabPage As DevExpress.XtraTab.XtraTabPage
-    Friend WithEvents _groupBox1 As GroupBox
     Friend WithEvents _summaryLabel As Label
     Friend WithEvents _coreStatusLabel As Label
-    Friend WithEvents _label9 As Label
     Friend WithEvents _summaryDataGridView As DataGridView
     Friend WithEvents _startProductionRunButton As Button
     Friend WithEvents _productionRunLabel As Label
     Friend WithEvents _fieldNameColumn As DataGridViewTextBoxColumn
     Friend WithEvents _fieldValueColumn As DataGridViewTextBoxColumn
-    Friend WithEvents _label1 As Label
     Friend WithEvents _inboundTileControl As DevExpress.XtraEditors.TileControl
     Friend WithEvents _outboundTileControl As DevExpress.XtraEditors.TileControl
     Friend WithEvents _outboundTileGroup As DevExpress.XtraEditors.TileGroup
@@ -74,9 +69,6 @@ Partial Public Class FrmMain
     Friend WithEvents _inboundNoneLabel As Label
     Friend WithEvents _ticketNumTextBox As TextBox
     Friend WithEvents _outputProcessComboBox As ComboBox
-    Friend WithEvents _label7 As Label
-    Friend WithEvents _label2 As Label
-    Friend WithEvents _label6 As Label
     Friend WithEvents _searchButton As Button
     Friend WithEvents _unitRelationshipsTreeView As TreeView
     Friend WithEvents _endDatePicker As DateTimePicker

@@ -46,9 +46,9 @@ Public Class FrmOutboundCreate
                             ' name contains Ripsaw or EJ Table Saw. Continue For skips the cell
                             ' swap below, so the value is later read by the text branch of
                             ' ProcessButtonPress.
-                            If Not (MachineCenterInfo.MachineCenter.Contains("Ripsaw") = False And
-                                    MachineCenterInfo.MachineCenter.Contains("EJ Ripsaw") = False And
-                                    MachineCenterInfo.MachineCenter.Contains("EJ Table Saw") = False) Then
+                            If Not (MachineCenterInfo.MachineCode.Contains("Ripsaw") = False And
+                                    MachineCenterInfo.MachineCode.Contains("EJ Ripsaw") = False And
+                                    MachineCenterInfo.MachineCode.Contains("EJ Table Saw") = False) Then
                                 Continue For
                             End If
                             DataCell.Items.AddRange({"--",
@@ -87,7 +87,7 @@ Public Class FrmOutboundCreate
                                 DataCell.Value = mUnitMaster.Grade
                             End If
                         Case "Ply:"
-                            If MachineCenterInfo.MachineCenter.Contains("EJ Table Saw") Then
+                            If MachineCenterInfo.MachineCode.Contains("EJ Table Saw") Then
                                 DataCell.Items.AddRange({"--",
                                                      "1",
                                                      "2",
@@ -100,7 +100,7 @@ Public Class FrmOutboundCreate
                                                      "2"})
                             End If
                         Case "Num. of Fill:"
-                            If MachineCenterInfo.MachineCenter.Contains("EJ Table Saw") Then
+                            If MachineCenterInfo.MachineCode.Contains("EJ Table Saw") Then
                                 DataCell.Items.AddRange({"--",
                                                      "0",
                                                      "1",
@@ -120,9 +120,9 @@ Public Class FrmOutboundCreate
                             Dim strItems As String() = MachineCenterInfo.ItemCodes.Split(",")
                             DataCell.Items.AddRange(strItems)
 
-                            If MachineCenterInfo.MachineCenter = "EJ Ripsaw" Or
-                               MachineCenterInfo.MachineCenter = "EJ Ripsaw B" Or
-                               MachineCenterInfo.MachineCenter = "EJ Ripsaw C" Then
+                            If MachineCenterInfo.MachineCode = "EJ Ripsaw" Or
+                               MachineCenterInfo.MachineCode = "EJ Ripsaw B" Or
+                               MachineCenterInfo.MachineCode = "EJ Ripsaw C" Then
                                 For Each FGItemCode As FGItemCode In mFGItemCodes
                                     DataCell.Items.Add(FGItemCode.ItemCode)
                                 Next
@@ -132,7 +132,7 @@ Public Class FrmOutboundCreate
                     If FieldName <> "Thickness:" Then
                         Row.Cells(1) = DataCell
                     Else
-                        If MachineCenterInfo.MachineCenter <> "EJ Table Saw" AndAlso MachineCenterInfo.MachineCenter <> "EJ Table Saw B" Then
+                        If MachineCenterInfo.MachineCode <> "EJ Table Saw" AndAlso MachineCenterInfo.MachineCode <> "EJ Table Saw B" Then
                             Row.Cells(1) = DataCell
                         End If
                     End If
@@ -269,24 +269,24 @@ Public Class FrmOutboundCreate
             ' A width that does not parse stays 0, which makes BF 0 and the RSA B division
             ' infinite.
             Double.TryParse(mFrmMain.mWidth, intWidth)
-            If MachineCenterInfo.MachineCenter = "RSA B" Then
+            If MachineCenterInfo.MachineCode = "RSA B" Then
                 ' Output entered as BF is turned back into LF as floor(BF / width / thickness *
                 ' 12). For example, 100 BF at 4 wide and 1 1/2 thick gives 200 LF. A non-numeric
                 ' BF makes CDbl throw into the outer Catch.
                 LF = Math.Floor(CDbl(mFrmMain.mBF) / intWidth / intThickness * 12)
                 BF = CDbl(mFrmMain.mBF)
-            ElseIf MachineCenterInfo.MachineCenter = "RSA A" Or
-               MachineCenterInfo.MachineCenter = "EJ Band Resaw" Or
-               MachineCenterInfo.MachineCenter = "EJ Drill Ripsaw" Or
-               MachineCenterInfo.MachineCenter = "EJ Drill Ripsaw B" Or
-               MachineCenterInfo.MachineCenter = "EJ Spindle Sander" Or
-               MachineCenterInfo.MachineCenter = "EJ Spindle Sander B" Or
-               MachineCenterInfo.MachineCenter = "EJ Table Saw" Or
-               MachineCenterInfo.MachineCenter = "EJ Table Saw B" Or
-               MachineCenterInfo.MachineCenter.Contains("Ripsaw") And chkEdgePrep.Checked Or
-               MachineCenterInfo.MachineCenter.Contains("Ripsaw") And chkFIL.Checked Or
-               MachineCenterInfo.MachineCenter = "EJ Table Saw" And mFrmMain.mAvgLength <> "" Or
-               MachineCenterInfo.MachineCenter = "EJ Table Saw B" And mFrmMain.mAvgLength <> "" Then
+            ElseIf MachineCenterInfo.MachineCode = "RSA A" Or
+               MachineCenterInfo.MachineCode = "EJ Band Resaw" Or
+               MachineCenterInfo.MachineCode = "EJ Drill Ripsaw" Or
+               MachineCenterInfo.MachineCode = "EJ Drill Ripsaw B" Or
+               MachineCenterInfo.MachineCode = "EJ Spindle Sander" Or
+               MachineCenterInfo.MachineCode = "EJ Spindle Sander B" Or
+               MachineCenterInfo.MachineCode = "EJ Table Saw" Or
+               MachineCenterInfo.MachineCode = "EJ Table Saw B" Or
+               MachineCenterInfo.MachineCode.Contains("Ripsaw") And chkEdgePrep.Checked Or
+               MachineCenterInfo.MachineCode.Contains("Ripsaw") And chkFIL.Checked Or
+               MachineCenterInfo.MachineCode = "EJ Table Saw" And mFrmMain.mAvgLength <> "" Or
+               MachineCenterInfo.MachineCode = "EJ Table Saw B" And mFrmMain.mAvgLength <> "" Then
 
                 Double.TryParse(mFrmMain.mPieces, intPieces)
                 Double.TryParse(mFrmMain.mAvgLength, intAvgLength)
@@ -323,7 +323,7 @@ Public Class FrmOutboundCreate
             OutboundRow.MaterialUM = MachineCenterInfo.OutputQuantityUnit
             OutboundRow.ItemCode = ""
             OutboundRow.Lengths = intNumOfFill
-            OutboundRow.OutputProcess = MachineCenterInfo.MachineCenter
+            OutboundRow.OutputProcess = MachineCenterInfo.MachineCode
             OutboundRow.Vendor = ""
             OutboundRow.PO_Nbr = ""
             OutboundRow.TimeStamp = DateTime.Now
@@ -331,9 +331,9 @@ Public Class FrmOutboundCreate
             ' Initialize Label
             Dim CurrentLabel As New VelvalinLabel()
 
-            If MachineCenterInfo.MachineCenter = "EJ Ripsaw" Or
-               MachineCenterInfo.MachineCenter = "EJ Ripsaw B" Or
-               MachineCenterInfo.MachineCenter = "EJ Ripsaw C" Or
+            If MachineCenterInfo.MachineCode = "EJ Ripsaw" Or
+               MachineCenterInfo.MachineCode = "EJ Ripsaw B" Or
+               MachineCenterInfo.MachineCode = "EJ Ripsaw C" Or
                chkFG.Checked Then
                 CurrentLabel.Direction = "Id"
                 ' In the custom format "1000" the leading 1 is a literal and the zeros are digit
@@ -344,15 +344,15 @@ Public Class FrmOutboundCreate
                 CurrentLabel.Direction = "Out"
                 CurrentLabel.LabelNum = mFrmMain.CurrentLabelNum.ToString("0000")
             End If
-            CurrentLabel.MachineCenter = MachineCenterInfo.MachineCenter
+            CurrentLabel.MachineCenter = MachineCenterInfo.MachineCode
             CurrentLabel.MachineID = App.Configuration.MachineID
             CurrentLabel.Type = cbType.Text
             ' An entered LF is used unless a Ripsaw or Table Saw center computed a non-zero LF
             ' above. With no LF entered, the computed value is used, which may be "0".
             If Not String.IsNullOrWhiteSpace(mFrmMain.mLF) Then
-                If MachineCenterInfo.MachineCenter.Contains("Ripsaw") And LF <> 0 _
-                    Or MachineCenterInfo.MachineCenter = "EJ Table Saw" And LF <> 0 _
-                    Or MachineCenterInfo.MachineCenter = "EJ Table Saw B" And LF <> 0 _
+                If MachineCenterInfo.MachineCode.Contains("Ripsaw") And LF <> 0 _
+                    Or MachineCenterInfo.MachineCode = "EJ Table Saw" And LF <> 0 _
+                    Or MachineCenterInfo.MachineCode = "EJ Table Saw B" And LF <> 0 _
                     Then
                     CurrentLabel.LF = LF.ToString
                 Else
@@ -376,7 +376,7 @@ Public Class FrmOutboundCreate
             ' and Ripsaw centers fall back to the entered text.
             If (intPieces > 0) Then
                 CurrentLabel.PC = intPieces.ToString
-            ElseIf CurrentLabel.MachineCenter.Contains("Ripsaw") Or CurrentLabel.MachineCenter = "EJ Ripsaw" Or MachineCenterInfo.MachineCenter = "EJ Ripsaw B" Or MachineCenterInfo.MachineCenter = "EJ Ripsaw C" Then
+            ElseIf CurrentLabel.MachineCenter.Contains("Ripsaw") Or CurrentLabel.MachineCenter = "EJ Ripsaw" Or MachineCenterInfo.MachineCode = "EJ Ripsaw B" Or MachineCenterInfo.MachineCode = "EJ Ripsaw C" Then
                 CurrentLabel.PC = mFrmMain.mPieces
             Else
                 CurrentLabel.PC = ""
@@ -441,7 +441,7 @@ Public Class FrmOutboundCreate
                 ' For example, species "POP", thickness "1", width "3" and lengths "8" give
                 ' "POP1x30008". PadRight fills the width to four characters, and COMBO is appended
                 ' further down for EJ Table Saw.
-                If MachineCenterInfo.MachineCenter = "EJ Table Saw" Or MachineCenterInfo.MachineCenter = "EJ Table Saw B" Then
+                If MachineCenterInfo.MachineCode = "EJ Table Saw" Or MachineCenterInfo.MachineCode = "EJ Table Saw B" Then
                     'Fix for when Using comboboxes in the same column where there is never an items codes
                     CurrentLabel.ItemCode = mFrmMain.mSpecies &
                                         mFrmMain.mItemCode &
@@ -450,7 +450,7 @@ Public Class FrmOutboundCreate
                                         mFrmMain.mLengths.Replace("--", "")
                 Else
                     If MachineCenterInfo.WidthRequired Then
-                        If MachineCenterInfo.MachineCenter = "EJ Band Resaw" Then
+                        If MachineCenterInfo.MachineCode = "EJ Band Resaw" Then
                             ' Only the first character of thickness is kept, so "1 1/2" and "1
                             ' 3/4" both give "1"; a blank thickness makes Substring throw. Species
                             ' "POP", grade "FG" and width "2.5in" give "POP1FGEL2.50WU", followed
@@ -461,10 +461,10 @@ Public Class FrmOutboundCreate
                                                 mFrmMain.mItemCode.Replace("--", "") & "EL" &
                                                 mFrmMain.mWidth.Replace("--", "").Replace("in", "").PadRight(4, "0") & "WU"
                         Else
-                            If mFrmMain.mItemCode = "" Or mFrmMain.mItemCode <> "" And MachineCenterInfo.MachineCenter.Contains("Ripsaw") Then
+                            If mFrmMain.mItemCode = "" Or mFrmMain.mItemCode <> "" And MachineCenterInfo.MachineCode.Contains("Ripsaw") Then
                                 mFrmMain.mItemCode = ""
                             End If
-                            If mFrmMain.mItemCode = "" And MachineCenterInfo.MachineCenter.Contains("Ripsaw") And chkFIL.Checked Then
+                            If mFrmMain.mItemCode = "" And MachineCenterInfo.MachineCode.Contains("Ripsaw") And chkFIL.Checked Then
                                 CurrentLabel.ItemCode = mFrmMain.mSpecies & "FIL" &
                                                 mFrmMain.mThickness.Replace("--", "").Substring(0, 1) &
                                                 mFrmMain.mGrade.Replace("--", "") &
@@ -479,10 +479,10 @@ Public Class FrmOutboundCreate
                             End If
                         End If
                     Else
-                        If mFrmMain.mItemCode = "" Or mFrmMain.mItemCode <> "" And MachineCenterInfo.MachineCenter.Contains("Ripsaw") Then
+                        If mFrmMain.mItemCode = "" Or mFrmMain.mItemCode <> "" And MachineCenterInfo.MachineCode.Contains("Ripsaw") Then
                             mFrmMain.mItemCode = ""
                         End If
-                        If MachineCenterInfo.MachineCenter = "EJ Table Saw" Then
+                        If MachineCenterInfo.MachineCode = "EJ Table Saw" Then
                             If mFrmMain.mItemCode = "COMBO" Then
                                 CurrentLabel.ItemCode = mFrmMain.mSpecies &
                                                 mFrmMain.mThickness.Replace("--", "").Substring(0, 1) &
@@ -493,7 +493,7 @@ Public Class FrmOutboundCreate
                                                     mFrmMain.mItemCode &
                                                     mFrmMain.mWidth.Replace("--", "").Replace("in", "").PadRight(4, "0")
                             End If
-                        ElseIf mFrmMain.mItemCode = "" And MachineCenterInfo.MachineCenter.Contains("Ripsaw") And chkFIL.Checked Then
+                        ElseIf mFrmMain.mItemCode = "" And MachineCenterInfo.MachineCode.Contains("Ripsaw") And chkFIL.Checked Then
                             ' Unlike the other branches, this keeps the full thickness and an "x",
                             ' with no width padding: "POPFIL1 1/2x2.5".
                             CurrentLabel.ItemCode = mFrmMain.mSpecies & "FIL" &
@@ -509,18 +509,18 @@ Public Class FrmOutboundCreate
                     ' Lengths that read as mixed (any text with "mix" or a hyphen) take "O"
                     ' instead of the lengths. The "--" marker contains a hyphen, so an unset
                     ' length also gives "O".
-                    If MachineCenterInfo.MachineCenter = "RSA A" Or MachineCenterInfo.MachineCenter = "RSA B" Then ' Item Code Outbound Suffix Check
+                    If MachineCenterInfo.MachineCode = "RSA A" Or MachineCenterInfo.MachineCode = "RSA B" Then ' Item Code Outbound Suffix Check
                         CurrentLabel.ItemCode += "O"
                     ElseIf mFrmMain.mLengths.ToLower.Contains("mix") Or mFrmMain.mLengths.Contains("-") Then
                         CurrentLabel.ItemCode += "O"
-                    ElseIf Not String.IsNullOrWhiteSpace(mFrmMain.mLengths.Replace("--", "")) And MachineCenterInfo.MachineCenter <> "EJ Planer C" Then
+                    ElseIf Not String.IsNullOrWhiteSpace(mFrmMain.mLengths.Replace("--", "")) And MachineCenterInfo.MachineCode <> "EJ Planer C" Then
                         CurrentLabel.ItemCode += mFrmMain.mLengths
                     End If
                 End If
             End If
 
             ' Additional Case for EJ Planer C
-            If MachineCenterInfo.MachineCenter = "EJ Planer C" Then
+            If MachineCenterInfo.MachineCode = "EJ Planer C" Then
                 ' This runs after the item-code branches, so it is added even to a chosen code.
                 CurrentLabel.ItemCode += "MSQ"
             End If
@@ -531,7 +531,7 @@ Public Class FrmOutboundCreate
             End If
 
             ' Both branches append the text COMBO, so every EJ Table Saw code ends with it.
-            If MachineCenterInfo.MachineCenter = "EJ Table Saw" Then
+            If MachineCenterInfo.MachineCode = "EJ Table Saw" Then
                 If mFrmMain.mItemCode = "COMBO" Then
                     CurrentLabel.ItemCode += mFrmMain.mItemCode
                 Else
@@ -549,11 +549,11 @@ Public Class FrmOutboundCreate
             ' the label BF. Any other output unit skips both branches, so nothing is handed over
             ' and the form stays open.
             If MachineCenterInfo.OutputQuantityUnit = "SQFT" Or MachineCenterInfo.OutputQuantityUnit = "BF" Then
-                If mFrmMain.mPly <> "" AndAlso (mFrmMain.MaterialAmtLeft < CurrentLabel.LF And (MachineCenterInfo.MachineCenter = "EJ Table Saw" Or MachineCenterInfo.MachineCenter = "EJ Table Saw B")) Then
+                If mFrmMain.mPly <> "" AndAlso (mFrmMain.MaterialAmtLeft < CurrentLabel.LF And (MachineCenterInfo.MachineCode = "EJ Table Saw" Or MachineCenterInfo.MachineCode = "EJ Table Saw B")) Then
                     BigMessageBox.Show("There is " & mFrmMain.MaterialAmtLeft.ToString & " " & MachineCenterInfo.InputQuantityUnit & " left, you need " & (CurrentLabel.LF * mFrmMain.mPly).ToString & " " & MachineCenterInfo.InputQuantityUnit, "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, 0)
                     AppLogger.LogMsg(LogLevel.Warning, "There is " & mFrmMain.MaterialAmtLeft.ToString & " " & MachineCenterInfo.InputQuantityUnit & " left, if you use " & (CurrentLabel.LF * mFrmMain.mPly).ToString & " " & MachineCenterInfo.InputQuantityUnit)
                     Exit Sub
-                ElseIf mFrmMain.MaterialAmtLeft < CurrentLabel.LF And MachineCenterInfo.MachineCenter.Contains("Ripsaw") = False Then
+                ElseIf mFrmMain.MaterialAmtLeft < CurrentLabel.LF And MachineCenterInfo.MachineCode.Contains("Ripsaw") = False Then
                     BigMessageBox.Show("There is " & mFrmMain.MaterialAmtLeft.ToString & " " & MachineCenterInfo.InputQuantityUnit & " left, you need " & CurrentLabel.LF & " " & MachineCenterInfo.InputQuantityUnit, "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, 0)
                     AppLogger.LogMsg(LogLevel.Warning, "There is " & mFrmMain.MaterialAmtLeft.ToString & " " & MachineCenterInfo.InputQuantityUnit & " left, if you use " & CurrentLabel.LF & " " & MachineCenterInfo.InputQuantityUnit)
                     Exit Sub
