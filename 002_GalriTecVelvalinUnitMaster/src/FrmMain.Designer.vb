@@ -338,12 +338,12 @@ Partial Class FrmMain
         Me.tcInbound.Groups.Add(Me.tgInbound)
         Me.tcInbound.HorizontalContentAlignment = DevExpress.Utils.HorzAlignment.Near
         Me.tcInbound.ItemPadding = New System.Windows.Forms.Padding(12, 8, 5, 8)
-        Me.tcInbound.Location = New System.Drawing.Point(0, 3)
+        Me.tcInbound.Location = New System.Drawing.Point(0, 40)
         Me.tcInbound.Margin = New System.Windows.Forms.Padding(2)
         Me.tcInbound.MaxId = 1
         Me.tcInbound.Name = "tcInbound"
         Me.tcInbound.Padding = New System.Windows.Forms.Padding(4)
-        Me.tcInbound.Size = New System.Drawing.Size(86, 11)
+        Me.tcInbound.Size = New System.Drawing.Size(1000, 100)
         Me.tcInbound.TabIndex = 163
         Me.tcInbound.Text = "tcInbound"
         Me.tcInbound.VerticalContentAlignment = DevExpress.Utils.VertAlignment.Top
@@ -358,12 +358,12 @@ Partial Class FrmMain
         Me.tcOutbound.AppearanceItem.Normal.Options.UseBackColor = True
         Me.tcOutbound.Groups.Add(Me.tgOutbound)
         Me.tcOutbound.HorizontalContentAlignment = DevExpress.Utils.HorzAlignment.Near
-        Me.tcOutbound.Location = New System.Drawing.Point(0, 20)
+        Me.tcOutbound.Location = New System.Drawing.Point(0, 180)
         Me.tcOutbound.Margin = New System.Windows.Forms.Padding(2)
         Me.tcOutbound.MaxId = 2
         Me.tcOutbound.Name = "tcOutbound"
         Me.tcOutbound.Padding = New System.Windows.Forms.Padding(4)
-        Me.tcOutbound.Size = New System.Drawing.Size(86, 11)
+        Me.tcOutbound.Size = New System.Drawing.Size(1000, 285)
         Me.tcOutbound.TabIndex = 164
         Me.tcOutbound.Text = "Outbound"
         Me.tcOutbound.VerticalContentAlignment = DevExpress.Utils.VertAlignment.Top
@@ -469,78 +469,78 @@ Partial Class FrmMain
         'cbOutputProcess
         Me.cbOutputProcess.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.0!)
         Me.cbOutputProcess.FormattingEnabled = True
-        Me.cbOutputProcess.Location = New System.Drawing.Point(28, 3)
+        Me.cbOutputProcess.Location = New System.Drawing.Point(330, 40)
         Me.cbOutputProcess.Margin = New System.Windows.Forms.Padding(2)
         Me.cbOutputProcess.Name = "cbOutputProcess"
-        Me.cbOutputProcess.Size = New System.Drawing.Size(20, 31)
+        Me.cbOutputProcess.Size = New System.Drawing.Size(220, 31)
         Me.cbOutputProcess.TabIndex = 170
         'txTicketNum
         Me.txTicketNum.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.0!)
-        Me.txTicketNum.Location = New System.Drawing.Point(80, 3)
+        Me.txTicketNum.Location = New System.Drawing.Point(570, 40)
         Me.txTicketNum.Margin = New System.Windows.Forms.Padding(2)
         Me.txTicketNum.Name = "txTicketNum"
-        Me.txTicketNum.Size = New System.Drawing.Size(14, 30)
+        Me.txTicketNum.Size = New System.Drawing.Size(180, 30)
         Me.txTicketNum.TabIndex = 169
         'Label6
         Me.Label6.BackColor = System.Drawing.SystemColors.Control
         Me.Label6.Font = New System.Drawing.Font("Microsoft Sans Serif", 16.0!)
-        Me.Label6.Location = New System.Drawing.Point(80, 1)
+        Me.Label6.Location = New System.Drawing.Point(570, 5)
         Me.Label6.Margin = New System.Windows.Forms.Padding(2, 0, 2, 0)
         Me.Label6.Name = "Label6"
-        Me.Label6.Size = New System.Drawing.Size(20, 6)
+        Me.Label6.Size = New System.Drawing.Size(180, 30)
         Me.Label6.TabIndex = 168
         Me.Label6.Text = "Ticket Number"
         'Label2
         Me.Label2.BackColor = System.Drawing.SystemColors.Control
         Me.Label2.Font = New System.Drawing.Font("Microsoft Sans Serif", 16.0!)
-        Me.Label2.Location = New System.Drawing.Point(13, 1)
+        Me.Label2.Location = New System.Drawing.Point(330, 5)
         Me.Label2.Margin = New System.Windows.Forms.Padding(2, 0, 2, 0)
         Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(10, 3)
+        Me.Label2.Size = New System.Drawing.Size(220, 30)
         Me.Label2.TabIndex = 167
         Me.Label2.Text = "Output Process"
         'labelTree
         Me.labelTree.BackColor = System.Drawing.SystemColors.Control
         Me.labelTree.Font = New System.Drawing.Font("Microsoft Sans Serif", 16.0!)
-        Me.labelTree.Location = New System.Drawing.Point(0, 1)
+        Me.labelTree.Location = New System.Drawing.Point(5, 5)
         Me.labelTree.Margin = New System.Windows.Forms.Padding(2, 0, 2, 0)
         Me.labelTree.Name = "labelTree"
-        Me.labelTree.Size = New System.Drawing.Size(10, 3)
+        Me.labelTree.Size = New System.Drawing.Size(300, 30)
         Me.labelTree.TabIndex = 166
         Me.labelTree.Text = "Production Schedule"
         'treeUnitRelationships
         Me.treeUnitRelationships.BackColor = System.Drawing.Color.White
         Me.treeUnitRelationships.Font = New System.Drawing.Font("Segoe UI", 25.0!)
         Me.treeUnitRelationships.LineColor = System.Drawing.Color.Empty
-        Me.treeUnitRelationships.Location = New System.Drawing.Point(2, 11)
+        Me.treeUnitRelationships.Location = New System.Drawing.Point(5, 85)
         Me.treeUnitRelationships.Margin = New System.Windows.Forms.Padding(2)
         Me.treeUnitRelationships.Name = "treeUnitRelationships"
-        Me.treeUnitRelationships.Size = New System.Drawing.Size(131, 62)
+        Me.treeUnitRelationships.Size = New System.Drawing.Size(994, 378)
         Me.treeUnitRelationships.TabIndex = 165
         'btnSearch
         Me.btnSearch.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.0!)
-        Me.btnSearch.Location = New System.Drawing.Point(98, 1)
+        Me.btnSearch.Location = New System.Drawing.Point(770, 36)
         Me.btnSearch.Margin = New System.Windows.Forms.Padding(2)
         Me.btnSearch.Name = "btnSearch"
-        Me.btnSearch.Size = New System.Drawing.Size(14, 5)
+        Me.btnSearch.Size = New System.Drawing.Size(120, 40)
         Me.btnSearch.TabIndex = 164
         Me.btnSearch.Text = "Search"
         'dtpEndDate
         Me.dtpEndDate.Font = New System.Drawing.Font("Segoe UI", 14.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.dtpEndDate.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
-        Me.dtpEndDate.Location = New System.Drawing.Point(13, 3)
+        Me.dtpEndDate.Location = New System.Drawing.Point(160, 40)
         Me.dtpEndDate.Margin = New System.Windows.Forms.Padding(2)
         Me.dtpEndDate.Name = "dtpEndDate"
-        Me.dtpEndDate.Size = New System.Drawing.Size(12, 29)
+        Me.dtpEndDate.Size = New System.Drawing.Size(150, 29)
         Me.dtpEndDate.TabIndex = 163
         Me.dtpEndDate.Value = New Date(2024, 12, 17, 13, 42, 27, 335)
         'dtpStartDate
         Me.dtpStartDate.Font = New System.Drawing.Font("Segoe UI", 14.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.dtpStartDate.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
-        Me.dtpStartDate.Location = New System.Drawing.Point(1, 3)
+        Me.dtpStartDate.Location = New System.Drawing.Point(5, 40)
         Me.dtpStartDate.Margin = New System.Windows.Forms.Padding(2)
         Me.dtpStartDate.Name = "dtpStartDate"
-        Me.dtpStartDate.Size = New System.Drawing.Size(12, 29)
+        Me.dtpStartDate.Size = New System.Drawing.Size(150, 29)
         Me.dtpStartDate.TabIndex = 162
         Me.dtpStartDate.Value = New Date(2024, 12, 17, 16, 30, 43, 0)
         'lblSummary
