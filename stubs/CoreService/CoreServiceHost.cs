@@ -127,7 +127,8 @@ namespace CoreService
             {
                 reply = new CoreResponse(ErrorCode.InvalidRequest, op + ": " + ex.Message);
             }
-            Log?.WriteLine("{0:HH:mm:ss} {1} -> {2} {3}", DateTime.Now, op, reply.ErrCode, reply.ErrMsg);
+            if (op != "Ping")
+                Log?.WriteLine("{0:HH:mm:ss} {1} -> {2} {3}", DateTime.Now, op, reply.ErrCode, reply.ErrMsg);
             try
             {
                 byte[] answer = Write(reply, reply.GetType());
