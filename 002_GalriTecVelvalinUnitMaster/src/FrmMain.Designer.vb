@@ -384,7 +384,7 @@ Partial Class FrmMain
         Me.GroupBox1.Margin = New System.Windows.Forms.Padding(2)
         Me.GroupBox1.Name = "GroupBox1"
         Me.GroupBox1.Padding = New System.Windows.Forms.Padding(2)
-        Me.GroupBox1.Size = New System.Drawing.Size(134, 63)
+        Me.GroupBox1.Size = New System.Drawing.Size(1000, 465)
         Me.GroupBox1.TabIndex = 161
         Me.GroupBox1.TabStop = False
         'dgvSummary

@@ -180,8 +180,9 @@ namespace CoreService
                 }
 
                 case "UnitMaster_GetByInboundAndOutboundUnit":
-                    return Found(_data.UnitMasters.Where(u => Number(u.InboundUnit) == r.InboundUnit && Number(u.OutboundUnit) == r.OutboundUnit).ToList(),
-                                 l => new CoreUnitMasterResponse(token, l));
+                    // No unit master is no error here: the program reads an empty list as a unit known
+                    // only as a purchased lot (RegisterUnitMaterial) or one not found (UpdateOutboundCosts).
+                    return new CoreUnitMasterResponse(token, _data.UnitMasters.Where(u => Number(u.InboundUnit) == r.InboundUnit && Number(u.OutboundUnit) == r.OutboundUnit).ToList());
 
                 case "UnitMaster_GetByInboundUnit":
                     return Found(_data.UnitMasters.Where(u => NoLeadingZeros(u.InboundUnit) == NoLeadingZeros(r.Key)).ToList(),
