@@ -74,15 +74,18 @@ Partial Public Class FrmMain
 
     Public Const TEMPLATE_VelvalinFGDetail As String =
         "^FO40,440^A0N,30,30^FDLength^FS^FO250,440^A0N,30,30^FDPieces^FS^FO450,440^A0N,30,30^FDLF^FS"
-    ' {0} row top, {1} Length, {2} row bottom, {3} Pieces, {4} LF.
+    ' BuildVelvalinLabel puts "~" before each detail row and before the in-box block, so both
+    ' begin with a comment field (^FX) for it to fall on, keeping the first field origin intact.
+    ' {0} row top, {1} Length, {2} row bottom (20 dots lower), {3} Pieces, {4} LF.
     Public Const TEMPLATE_VelvalinFGDETAILSDATA As String =
-        "^FO40,{0}^A0N,30,30^FD{1}^FS^FO250,{0}^A0N,30,30^FD{3}^FS^FO450,{0}^A0N,30,30^FD{4}^FS^FO40,{2}^GB600,1,1^FS"
+        "^FX^FO40,{0}^A0N,20,20^FD{1}^FS^FO250,{0}^A0N,20,20^FD{3}^FS^FO450,{0}^A0N,20,20^FD{4}^FS^FO40,{2}^GB600,1,1^FS"
     ' {0} CountedBy, {1} DateField, {2} LabelNum, {3}-{5} current number block, {6}-{8} tracking
-    ' block, {9} dimension line.
+    ' block, {9} dimension line. Both blocks get the same rows (text 18 dots apart), so the
+    ' tracking block sits in its own column right of the barcode.
     Public Const TEMPLATE_VelvalinFGInBoxData As String =
-        "^FO40,{3}^A0N,25,25^FDCounted By: {0}^FS^FO40,{4}^A0N,25,25^FDDate: {1}^FS" &
-        "^FO400,{5}^BCN,60,Y,N,N^FD{2}^FS^FO40,{6}^A0N,20,20^FDTracking^FS^FO40,{7}^GB600,1,1^FS" &
-        "^FO400,{8}^A0N,20,20^FD{2}^FS^FO40,{9}^GB600,3,3^FS"
+        "^FX^FO40,{3}^A0N,16,16^FDCounted By: {0}^FS^FO40,{4}^A0N,16,16^FDDate: {1}^FS" &
+        "^FO400,{5}^BCN,30,Y,N,N^FD{2}^FS^FO615,{8}^GB1,50,1^FS^FO630,{6}^A0N,16,16^FDTracking^FS" &
+        "^FO630,{7}^A0N,16,16^FD{2}^FS^FO40,{9}^GB600,3,3^FS"
     Public Const TEMPLATE_VelvalinFGLabelAffix As String =
         "^FO30,120^A0N,40,40^FDAFFIX {1}^FS^FO30,170^A0N,30,30^FDSize: {2}  Ply: {9}^FS" &
         "^FO30,210^A0N,30,30^FDLF: {3}  BF: {4}  PC: {5}^FS^FO30,300^BCN,100,Y,N,N^FD{0}^FS^XZ"

@@ -462,7 +462,9 @@ Partial Public Class FrmMain
 
                         Else
                             ' When the form is cancelled, no number, cost, log or print is made.
-                            ' Only the queue swap and the title refresh run.
+                            ' The per-ply LF is multiplied back, then the queue swap and the title
+                            ' refresh run.
+                            If Not String.IsNullOrWhiteSpace(el.Ply) Then el.LF = CDbl(el.LF) * LFR
                             For Each rl In dictReturnLabels
                                 PrintQueue.Remove(rl.Key)
                                 PrintQueue.Add(rl.Value)
