@@ -206,9 +206,9 @@ Partial Public Class FrmMain
 
                             Dim TotalMaterial As Integer = 0
 
-                            ' SHT and FT2 outputs are measured in LF and BF output in BF. Any
-                            ' other unit yields 0.
-                            If mMachineCenter.OutputQuantityUnit = DataConstants.QuantityUnit.SHT.ToString Or mMachineCenter.OutputQuantityUnit = DataConstants.QuantityUnit.FT2.ToString Then
+                            ' LF, TOTAL_LF, SHT and FT2 outputs are measured in LF and BF output
+                            ' in BF. Any other unit yields 0.
+                            If mMachineCenter.OutputQuantityUnit = "LF" Or mMachineCenter.OutputQuantityUnit = "TOTAL_LF" Or mMachineCenter.OutputQuantityUnit = DataConstants.QuantityUnit.SHT.ToString Or mMachineCenter.OutputQuantityUnit = DataConstants.QuantityUnit.FT2.ToString Then
                                 TotalMaterial = el.LF
                             ElseIf mMachineCenter.OutputQuantityUnit = DataConstants.QuantityUnit.BF.ToString Then
                                 TotalMaterial = el.BF
@@ -233,8 +233,7 @@ Partial Public Class FrmMain
                                 Next
                                 TotalLegacyCost = UMCost.TotalMaterialCost
                                 ' This rounds to cents with the default banker's rounding. For
-                                ' example, 1250 / 400 = 3.125 gives 3.12. A TotalMaterial of 0
-                                ' throws here and ends in the catch below.
+                                ' example, 1250 / 400 = 3.125 gives 3.12.
                                 CostPerUnit = Math.Round(TotalLegacyCost / TotalMaterial, 2)
                                 Dim SelectedItemcode = UMCost.ItemCode
                                 Vendor = UMCost.Vendor

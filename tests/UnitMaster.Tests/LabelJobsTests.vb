@@ -32,9 +32,15 @@ Public Class LabelJobsTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub Clicking_a_queued_tile_numbers_stores_and_prints_the_label_after_the_ticket_dialog()
-        Using station As New TestStation("B42")
+    ''' <summary>
+    ''' The label's unit master holds the output in the center's output unit: BF on B42, LF on B43.
+    ''' Only BF output is consumed from the inbound material as the label prints.
+    ''' </summary>
+    <Theory>
+    <InlineData("B42", 80, 320)>
+    <InlineData("B43", 240, 400)>
+    Public Sub Clicking_a_queued_tile_numbers_stores_and_prints_the_label_after_the_ticket_dialog(center As String, stored As Integer, left As Integer)
+        Using station As New TestStation(center)
             Dim form = StartAndScan(station, "100201")
             Dim tile = CreateOutbound(form, "Width:=4", "LF:=240")
             ' Cancelling the ticket dialog prints and stores nothing.
@@ -45,13 +51,13 @@ Public Class LabelJobsTests
             Assert.Equal("100204", tile.Elements(0).Text)
             Assert.Equal(Color.DarkGreen, tile.AppearanceItem.Normal.BackColor)
             Assert.Empty(form.PrintQueue)
-            Assert.Equal(320, form.MaterialAmtLeft)
+            Assert.Equal(left, form.MaterialAmtLeft)
             Dim data = CoreData(station)
             Assert.Contains(data("Tickets"), Function(t) t("LabelNum").ToString() = "100204" AndAlso t("Direction").ToString() = "Out")
             Dim units = data("UnitMasters")
-            Assert.Contains(units, Function(u) u("InboundUnit").ToString() = "100204" AndAlso u("OutboundUnit").ToString() = "100204" AndAlso CInt(u("UnusedMaterialAmt")) = 80)
+            Assert.Contains(units, Function(u) u("InboundUnit").ToString() = "100204" AndAlso u("OutboundUnit").ToString() = "100204" AndAlso CInt(u("UnusedMaterialAmt")) = stored)
             Assert.Contains(units, Function(u) u("InboundUnit").ToString() = "100201" AndAlso u("OutboundUnit").ToString() = "100204")
-            Assert.Equal(320, CInt(units.Single(Function(u) CInt(u("RecId")) = 1)("UnusedMaterialAmt")))
+            Assert.Equal(left, CInt(units.Single(Function(u) CInt(u("RecId")) = 1)("UnusedMaterialAmt")))
 
             Dim zpl = WaitForLabels(station, 1).Single()
             Assert.StartsWith("^XA", zpl)
