@@ -371,7 +371,7 @@ Partial Public Class FrmMain
                                     lblUMUsed.Text = "Total Output: " + TotalDisplayedOutput.ToString + " " + mMachineCenter.OutputQuantityUnit
 
                                     ConsumeInboundMaterial(True, ticketForm.mVelvalinLabel.BF, Nothing, OutboundFGDetails)
-                                ElseIf mMachineCenter.OutputQuantityUnit = DataConstants.QuantityUnit.SHT.ToString Or mMachineCenter.OutputQuantityUnit = DataConstants.QuantityUnit.FT2.ToString Then
+                                ElseIf mMachineCenter.OutputQuantityUnit = "LF" Or mMachineCenter.OutputQuantityUnit = "TOTAL_LF" Or mMachineCenter.OutputQuantityUnit = DataConstants.QuantityUnit.SHT.ToString Or mMachineCenter.OutputQuantityUnit = DataConstants.QuantityUnit.FT2.ToString Then
                                     If ticketForm.mVelvalinLabel.ItemCode.Substring(ticketForm.mVelvalinLabel.ItemCode.Length - 2) <> "IB" Then
 
                                         Me.TotalOutput += CInt(ticketForm.mVelvalinLabel.LF)

@@ -123,15 +123,15 @@ Partial Public Class FrmMain
                 If TotalOutput = 0 Or TotalDisplayedOutput = 0 Then
                     ' This totals the backup labels. Labels whose ItemCode ends in "CK" are
                     ' skipped. An ItemCode shorter than 2 characters makes Substring throw, and
-                    ' the run is not closed. Units other than LBS, BF and BDFT add nothing.
+                    ' the run is not closed. Units other than LBS, BF, BDFT, LF and TOTAL_LF add nothing.
                     For Each outlabel In OutboundBackupList
                         If mMachineCenter.OutputQuantityUnit = "LBS" Then
                             If outlabel.ItemCode.Substring(outlabel.ItemCode.Length - 2) <> "CK" Then
-                                ' For LBS the label's BF value is counted, and for BF/BDFT its LF
+                                ' For LBS the label's BF value is counted, and for the others its LF
                                 ' value. CInt rounds half to even, so 2.5 adds 2.
                                 TotalOutput += CInt(outlabel.BF)
                             End If
-                        ElseIf mMachineCenter.OutputQuantityUnit = "BF" Or mMachineCenter.OutputQuantityUnit = "BDFT" Then
+                        ElseIf mMachineCenter.OutputQuantityUnit = "BF" Or mMachineCenter.OutputQuantityUnit = "BDFT" Or mMachineCenter.OutputQuantityUnit = "LF" Or mMachineCenter.OutputQuantityUnit = "TOTAL_LF" Then
                             If outlabel.ItemCode.Substring(outlabel.ItemCode.Length - 2) <> "CK" Then
                                 TotalOutput += CInt(outlabel.LF)
                             End If

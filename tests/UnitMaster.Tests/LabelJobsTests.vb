@@ -34,11 +34,12 @@ Public Class LabelJobsTests
 
     ''' <summary>
     ''' The label's unit master holds the output in the center's output unit: BF on B42, LF on B43.
-    ''' Only BF output is consumed from the inbound material as the label prints.
+    ''' The printed output, BF or LF, is consumed from the inbound material as the label prints,
+    ''' and ending the run counts the label's LF as its output.
     ''' </summary>
     <Theory>
     <InlineData("B42", 80, 320)>
-    <InlineData("B43", 240, 400)>
+    <InlineData("B43", 240, 160)>
     Public Sub Clicking_a_queued_tile_numbers_stores_and_prints_the_label_after_the_ticket_dialog(center As String, stored As Integer, left As Integer)
         Using station As New TestStation(center)
             Dim form = StartAndScan(station, "100201")
@@ -63,6 +64,9 @@ Public Class LabelJobsTests
             Assert.StartsWith("^XA", zpl)
             Assert.EndsWith("^XZ", zpl)
             Assert.Equal({"FG 100204", "Item: POP1FGEL40008", "Size: 1x4", "LF: 240  BF: 80  PC: ", "Lengths: 8"}, Fields(zpl).Where(Function(f) Not f.StartsWith("Counted") AndAlso Not f.StartsWith("Date") AndAlso f <> "Tracking" AndAlso f <> "100204"))
+
+            TestStation.WithDialogs(Sub() form.btnEndProdRun.PerformClick(), TestStation.Click("btnYes"))
+            Assert.Equal(240, CInt(CoreData(station)("ProductionRuns").Where(Function(r) r("MachineCenter").ToString() = center).Last()("OutputMaterial")))
         End Using
     End Sub
 
