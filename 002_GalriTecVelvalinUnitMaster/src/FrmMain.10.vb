@@ -373,7 +373,7 @@ Partial Public Class FrmMain
             Next
 
             If ticketchosen = False Then
-                BigMessageBox.Show(String.Format("Choose a tile in the '{0}' Section Before Adding Outbound Units", mMachineCenter.InputQuantityUnit), "No ticket chosen", MessageBoxIcon.Exclamation, MessageBoxIcon.None, MessageBoxDefaultButton.Button1, 0)
+                BigMessageBox.Show(String.Format("Choose a tile in the '{0}' Section Before Adding Outbound Units", mMachineCenter.InputQuantityUnit), "No ticket chosen", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, 0)
                 Exit Sub
             Else
                 ' Sums the unused amount across every loaded unit master. A total of zero or less
@@ -384,7 +384,7 @@ Partial Public Class FrmMain
                 Next
 
                 If MaterialAmtLeft <= 0 Then
-                    BigMessageBox.Show(String.Format("The selected Unit Master info has no outbound amount to use. Choose shipped amount to send shipped PCs in the {0} section.", mMachineCenter.InputQuantityUnit), "No outbound qty", MessageBoxIcon.Exclamation, MessageBoxIcon.None, MessageBoxDefaultButton.Button1, 0)
+                    BigMessageBox.Show(String.Format("The selected Unit Master info has no outbound amount to use. Choose shipped amount to send shipped PCs in the {0} section.", mMachineCenter.InputQuantityUnit), "No outbound qty", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, 0)
                     Exit Sub
                 Else
                     Dim ticketresp As CoreTicketLogResponse = Nothing
@@ -393,7 +393,7 @@ Partial Public Class FrmMain
                     Dim VelvalinTicket As VelvalinLabel = ticketresp.TicketResponse
 
                     If VelvalinTicket Is Nothing Then
-                        BigMessageBox.Show(String.Format("Error fetching input ticket data for Unit Master: {0}", ticketNumChosen), "Error", MessageBoxIcon.Exclamation, MessageBoxIcon.None, MessageBoxDefaultButton.Button1, 0)
+                        BigMessageBox.Show(String.Format("Error fetching input ticket data for Unit Master: {0}", ticketNumChosen), "Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, 0)
                         Exit Sub
                     End If
 
@@ -414,7 +414,7 @@ Partial Public Class FrmMain
                                     If numPCs > 0 Then
 
                                     Else
-                                        BigMessageBox.Show("Invalid or No PCs Entered.", "Error", MessageBoxIcon.Exclamation, MessageBoxIcon.None, MessageBoxDefaultButton.Button1, 0)
+                                        BigMessageBox.Show("Invalid or No PCs Entered.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, 0)
                                         Exit Sub
                                     End If
                                 Else
@@ -422,7 +422,7 @@ Partial Public Class FrmMain
                                 End If
                             End Using
                         Catch ex As Exception
-                            BigMessageBox.Show("No PCs Number Specified", "Error", MessageBoxIcon.Exclamation, MessageBoxIcon.None, MessageBoxDefaultButton.Button1, 0)
+                            BigMessageBox.Show("No PCs Number Specified", "Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, 0)
                             Exit Sub
                         End Try
 

@@ -203,11 +203,11 @@ Partial Public Class FrmMain
                     ElseIf umitem.UnusedMaterialAmt <> 0 Then
                         updateAmt = updateAmt - umitem.UnusedMaterialAmt
                         MaterialAmtLeft -= umitem.UnusedMaterialAmt
+                        If updateCore Then TotalInput -= umitem.UnusedMaterialAmt
                         umitem.UnusedMaterialAmt = 0
                         If updateCore Then
                             umitem.TotalMaterialCost = umitem.UMCost * umitem.UnusedMaterialAmt
                             _quantities.Add(umitem.UMCost)
-                            TotalInput -= updateAmt
                         End If
                         If clickedTile IsNot Nothing Then
                             SaveUnitMaster(umitem, 0, clickedTile)

@@ -116,7 +116,7 @@ Partial Public Class FrmMain
                 Next
                 Return True
             Else
-                BigMessageBox.Show("Core Connection Error " & resp.ErrMsg, "Error Attempting to Retrieve Machine Centers", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, CType(0, MessageBoxOptions))
+                BigMessageBox.Show("Core Connection Error " & resp?.ErrMsg, "Error Attempting to Retrieve Machine Centers", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, CType(0, MessageBoxOptions))
             End If
         End If
         ' Reached when the core is not authenticated or the lookup failed.
@@ -155,7 +155,8 @@ Partial Public Class FrmMain
             If autoAssign = True Then
                 Dim tempRun As New ProductionRunMaster
                 ' With no earlier runs the new run is named "RUN 1". Otherwise every digit in the
-                ' latest run's name is kept and one is added, e.g. "RUN 41" becomes "RUN 42".
+                ' latest run's name is kept and one is added, e.g. "RUN 41" becomes "RUN 42"; a name
+                ' with no digits counts as 0.
                 If resp.ProductionRunList Is Nothing OrElse
                             resp.ProductionRunList.Count = 0 Then
 
@@ -180,7 +181,7 @@ Partial Public Class FrmMain
                                     }
                 Else
                     'Grab the number from the last value
-                    Dim numb As Integer = Convert.ToInt32(Regex.Replace(resp.ProductionRunList(0).ProdRun, "[^0-9]", "")) + 1
+                    Dim numb As Integer = Convert.ToInt32("0" & Regex.Replace(resp.ProductionRunList(0).ProdRun, "[^0-9]", "")) + 1
 
                     tempRun = New ProductionRunMaster With {
                                 .ProdRun = "RUN " & numb.ToString,

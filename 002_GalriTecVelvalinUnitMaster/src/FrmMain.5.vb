@@ -209,7 +209,7 @@ Partial Public Class FrmMain
                                             ConsumeInboundMaterial(False, 0, Nothing, False)
                                         Else
                                             BigMessageBox.Show(AppStrings.StringLookup.GetString(19560), "Input Error", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1, 0)
-                                            AppLogger.LogMsg(LogLevel.Warning, AppStrings.StringLookup.GetString(19648), unitResponse.ErrMsg)
+                                            AppLogger.LogMsg(LogLevel.Warning, AppStrings.StringLookup.GetString(19648), insertResponse.ErrMsg)
                                         End If
                                     End If
                                 End If

@@ -177,7 +177,8 @@ Partial Public Class FrmMain
             Next
             If unitId <> "" Then
                 ' Strips all leading zeros ("000123" becomes "123"). The retry below then adds one
-                ' zero back ("0123") unless the trimmed id is six characters long.
+                ' zero back ("0123") unless the trimmed id is six characters long: that one has no
+                ' other form and is looked up again as the tile shows it.
                 unitId = unitId.TrimStart("0")
                 ' get SageUnitMaster record for this UnitID
                 Dim sageUnitMasterResponse As CoreSageUnitMasterResponse = Nothing
@@ -186,7 +187,7 @@ Partial Public Class FrmMain
                     sageUnitMaster = sageUnitMasterResponse.SageUnitMasterList(0)
                 Else
                     If unitId.Length = 6 Then
-                        unitId = unitId.Substring(1)
+                        unitId = labelNum
                     Else
                         unitId = "0" & unitId
                     End If

@@ -49,10 +49,8 @@ Partial Public Class FrmMain
 
                     AppLogger.LogMsg(LogLevel.Informational, $"Fetching Outbound UnitMaster {outboundUM}")
                     Dim coreResponse As CoreUnitMasterResponse = Nothing
-                    ' The same number is passed as both the inbound and the outbound unit. "And"
-                    ' always evaluates both operands, so coreResponse is read even when the call
-                    ' returns False.
-                    If _coreClient.UnitMaster_GetByInboundAndOutboundUnit(CLng(outboundUM), CLng(outboundUM), coreResponse) And Not coreResponse.IsError Then
+                    ' The same number is passed as both the inbound and the outbound unit.
+                    If _coreClient.UnitMaster_GetByInboundAndOutboundUnit(CLng(outboundUM), CLng(outboundUM), coreResponse) AndAlso Not coreResponse.IsError Then
                         If coreResponse.UnitMasterList IsNot Nothing AndAlso coreResponse.UnitMasterList.Count > 0 Then
                             ' Only the first matching UnitMaster is costed.
                             tempOutboundUM = coreResponse.UnitMasterList(0)
@@ -61,7 +59,7 @@ Partial Public Class FrmMain
                             AppLogger.LogMsg(LogLevel.Informational, $"No UnitMasters found for Outbound Unit {outboundUM}")
                         End If
                     Else
-                        AppLogger.LogMsg(LogLevel.Informational, $"Failed to fetch UnitMaster for Inbound Unit {outboundUM}: {coreResponse.ErrMsg}")
+                        AppLogger.LogMsg(LogLevel.Informational, $"Failed to fetch UnitMaster for Inbound Unit {outboundUM}: {coreResponse?.ErrMsg}")
                     End If
                 Next
 
@@ -70,9 +68,10 @@ Partial Public Class FrmMain
                     TotalUnUsedMaterial += outboundUM.UnusedMaterialAmt
                 Next
 
-                ' If the total is zero, the division below throws, the Catch logs it, and no
-                ' outbound unit is updated.
+                ' With no unused outbound material there is nothing to spread, and no outbound unit
+                ' is updated.
                 AppLogger.LogMsg(LogLevel.Informational, $"Total Unused Material = {TotalUnUsedMaterial}")
+                If TotalUnUsedMaterial = 0 Then Return
 
                 'Determine the Material Cost for each unused material
                 Dim unUsedCost As Decimal = TotalMaterialCost / TotalUnUsedMaterial
@@ -92,8 +91,8 @@ Partial Public Class FrmMain
                     AppLogger.LogMsg(LogLevel.Informational, $"Setting Outbound Unit {outboundUM.OutboundUnit} TotalMaterialCost = {outboundUM.TotalMaterialCost}, UMCost = {outboundUM.UMCost}")
 
                     Dim coreres As CoreResponse = Nothing
-                    If Not _coreClient.UnitMaster_Update(outboundUM, coreres) Or coreres.IsError Then
-                        AppLogger.LogMsg(LogLevel.Informational, $"Unable to update Outbound Unit {outboundUM.OutboundUnit} with cost. ErrMsg = {coreres.ErrMsg}")
+                    If Not _coreClient.UnitMaster_Update(outboundUM, coreres) OrElse coreres.IsError Then
+                        AppLogger.LogMsg(LogLevel.Informational, $"Unable to update Outbound Unit {outboundUM.OutboundUnit} with cost. ErrMsg = {coreres?.ErrMsg}")
                         ' Units updated before this failure keep their new cost. Later units in
                         ' the list are not updated.
                         Return
@@ -102,6 +101,7 @@ Partial Public Class FrmMain
             End If
         Catch ex As Exception
             AppLogger.LogMsg(LogLevel.Errors, "Unable to update outbound costs (UpdateOutboundCosts). {0}", ex.Message)
+            BigMessageBox.Show("Unable to update outbound costs." & vbCrLf & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, 0)
         End Try
     End Sub
 
@@ -125,13 +125,13 @@ Partial Public Class FrmMain
                     ' skipped. An ItemCode shorter than 2 characters makes Substring throw, and
                     ' the run is not closed. Units other than LBS, BF, BDFT, LF and TOTAL_LF add nothing.
                     For Each outlabel In OutboundBackupList
-                        If mMachineCenter.OutputQuantityUnit = "LBS" Then
+                        If mMachineCenter.OutputQuantityUnit = "LBS" Or mMachineCenter.OutputQuantityUnit = "BF" Or mMachineCenter.OutputQuantityUnit = "BDFT" Then
                             If outlabel.ItemCode.Substring(outlabel.ItemCode.Length - 2) <> "CK" Then
-                                ' For LBS the label's BF value is counted, and for the others its LF
-                                ' value. CInt rounds half to even, so 2.5 adds 2.
+                                ' For LBS, BF and BDFT the label's BF value is counted, and for LF and
+                                ' TOTAL_LF its LF value. CInt rounds half to even, so 2.5 adds 2.
                                 TotalOutput += CInt(outlabel.BF)
                             End If
-                        ElseIf mMachineCenter.OutputQuantityUnit = "BF" Or mMachineCenter.OutputQuantityUnit = "BDFT" Or mMachineCenter.OutputQuantityUnit = "LF" Or mMachineCenter.OutputQuantityUnit = "TOTAL_LF" Then
+                        ElseIf mMachineCenter.OutputQuantityUnit = "LF" Or mMachineCenter.OutputQuantityUnit = "TOTAL_LF" Then
                             If outlabel.ItemCode.Substring(outlabel.ItemCode.Length - 2) <> "CK" Then
                                 TotalOutput += CInt(outlabel.LF)
                             End If
@@ -200,11 +200,11 @@ Partial Public Class FrmMain
                     Dim coreProductionResponse As CoreProductionRunMasterResponse
                     _coreClient.ProductionRunMaster_GetByMachineCenterAndMachineID("BreakDown", App.Configuration.MachineID, coreProductionResponse)
                     'Update Co-Production PRs
-                    If Not coreProductionResponse.IsError Then
+                    If Not coreProductionResponse.IsError AndAlso Not coreResponse.IsError Then
                         If coreProductionResponse.ProductionRunList IsNot Nothing Then
                             If Not coreProductionResponse.ProductionRunList.Count = 0 Then
-                                ' The partner run is closed only when the first run returned for
-                                ' this MachineID is not already Closed.
+                                ' The partner run is closed only when this run's own update succeeded
+                                ' and the first run returned for this MachineID is not already Closed.
                                 If Not coreProductionResponse.ProductionRunList(0).Status = "Closed" Then
                                     Dim tempProdRun As ProductionRunMaster = coreProductionResponse.ProductionRunList(0)
                                     ' This is reset so that the check after the pairing block
@@ -226,7 +226,7 @@ Partial Public Class FrmMain
                     Dim coreProductionResponse As CoreProductionRunMasterResponse
                     _coreClient.ProductionRunMaster_GetByMachineCenterAndMachineID("Pairmate", App.Configuration.MachineID, coreProductionResponse)
                     'Update Co-Production PRs
-                    If Not coreProductionResponse.IsError Then
+                    If Not coreProductionResponse.IsError AndAlso Not coreResponse.IsError Then
                         If coreProductionResponse.ProductionRunList IsNot Nothing Then
                             If Not coreProductionResponse.ProductionRunList.Count = 0 Then
                                 If Not coreProductionResponse.ProductionRunList(0).Status = "Closed" Then

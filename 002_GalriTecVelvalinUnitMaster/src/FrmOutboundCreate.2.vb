@@ -18,7 +18,7 @@ Partial Public Class FrmOutboundCreate
         mProdRun = prodRun
         mFGItemCodes = If(fgItemCodes, New List(Of FGItemCode))
         mUnitMaster = If(unitMaster, New SageUnitMaster)
-        PrevInput = prevInput
+        Me.PrevInput = prevInput
         mLabel = label
         ' FG lines belong to the one unit this dialog creates.
         FrmFGOutboundDetails.FGData = Nothing

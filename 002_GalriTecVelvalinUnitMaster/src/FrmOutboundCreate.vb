@@ -348,8 +348,9 @@ Public Class FrmOutboundCreate
             CurrentLabel.MachineID = App.Configuration.MachineID
             CurrentLabel.Type = cbType.Text
             ' An entered LF is used unless a Ripsaw or Table Saw center computed a non-zero LF
-            ' above. With no LF entered, the computed value is used, which may be "0".
-            If Not String.IsNullOrWhiteSpace(mFrmMain.mLF) Then
+            ' above. With no LF entered (blank or "--"), the computed value is used, which may be
+            ' "0".
+            If Not String.IsNullOrWhiteSpace(mFrmMain.mLF) AndAlso mFrmMain.mLF <> "--" Then
                 If MachineCenterInfo.MachineCode.Contains("Ripsaw") And LF <> 0 _
                     Or MachineCenterInfo.MachineCode = "EJ Table Saw" And LF <> 0 _
                     Or MachineCenterInfo.MachineCode = "EJ Table Saw B" And LF <> 0 _
@@ -361,11 +362,11 @@ Public Class FrmOutboundCreate
             Else
                 CurrentLabel.LF = LF.ToString
             End If
-            If Not String.IsNullOrWhiteSpace(mFrmMain.mPly) Then
+            ' A ply left at "--" is not entered, so the label gets no ply.
+            If Not String.IsNullOrWhiteSpace(mFrmMain.mPly) AndAlso mFrmMain.mPly <> "--" Then
                 CurrentLabel.Ply = mFrmMain.mPly & " Ply"
                 ' CurrentLabel.LF is text here. The multiplication converts both sides to numbers
-                ' and stores the product back as text, e.g. LF "120" with ply "2" gives "240". A
-                ' non-numeric ply such as "--" throws and ends in the outer Catch.
+                ' and stores the product back as text, e.g. LF "120" with ply "2" gives "240".
                 CurrentLabel.LF *= mFrmMain.mPly
             End If
             CurrentLabel.Cap = mFrmMain.mCap
@@ -549,7 +550,7 @@ Public Class FrmOutboundCreate
             ' the label BF. Any other output unit skips both branches, so nothing is handed over
             ' and the form stays open.
             If MachineCenterInfo.OutputQuantityUnit = "SQFT" Or MachineCenterInfo.OutputQuantityUnit = "BF" Then
-                If mFrmMain.mPly <> "" AndAlso (mFrmMain.MaterialAmtLeft < CurrentLabel.LF And (MachineCenterInfo.MachineCode = "EJ Table Saw" Or MachineCenterInfo.MachineCode = "EJ Table Saw B")) Then
+                If mFrmMain.mPly <> "" AndAlso mFrmMain.mPly <> "--" AndAlso (mFrmMain.MaterialAmtLeft < CurrentLabel.LF And (MachineCenterInfo.MachineCode = "EJ Table Saw" Or MachineCenterInfo.MachineCode = "EJ Table Saw B")) Then
                     BigMessageBox.Show("There is " & mFrmMain.MaterialAmtLeft.ToString & " " & MachineCenterInfo.InputQuantityUnit & " left, you need " & (CurrentLabel.LF * mFrmMain.mPly).ToString & " " & MachineCenterInfo.InputQuantityUnit, "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, 0)
                     AppLogger.LogMsg(LogLevel.Warning, "There is " & mFrmMain.MaterialAmtLeft.ToString & " " & MachineCenterInfo.InputQuantityUnit & " left, if you use " & (CurrentLabel.LF * mFrmMain.mPly).ToString & " " & MachineCenterInfo.InputQuantityUnit)
                     Exit Sub

@@ -35,7 +35,7 @@ Public Class LabelJobsTests
     ''' <summary>
     ''' The label's unit master holds the output in the center's output unit: BF on B42, LF on B43.
     ''' The printed output, BF or LF, is consumed from the inbound material as the label prints,
-    ''' and ending the run counts the label's LF as its output.
+    ''' and ending the run counts it as the run's output.
     ''' </summary>
     <Theory>
     <InlineData("B42", 80, 320)>
@@ -66,7 +66,7 @@ Public Class LabelJobsTests
             Assert.Equal({"FG 100204", "Item: POP1FGEL40008", "Size: 1x4", "LF: 240  BF: 80  PC: ", "Lengths: 8"}, Fields(zpl).Where(Function(f) Not f.StartsWith("Counted") AndAlso Not f.StartsWith("Date") AndAlso f <> "Tracking" AndAlso f <> "100204"))
 
             TestStation.WithDialogs(Sub() form.btnEndProdRun.PerformClick(), TestStation.Click("btnYes"))
-            Assert.Equal(240, CInt(CoreData(station)("ProductionRuns").Where(Function(r) r("MachineCenter").ToString() = center).Last()("OutputMaterial")))
+            Assert.Equal(stored, CInt(CoreData(station)("ProductionRuns").Where(Function(r) r("MachineCenter").ToString() = center).Last()("OutputMaterial")))
         End Using
     End Sub
 
@@ -114,17 +114,33 @@ Public Class LabelJobsTests
         End Using
     End Sub
 
-    ''' <summary>LF, BF, pieces, item code and direction as FrmOutboundCreate derives them per center.</summary>
+    ''' <summary>
+    ''' LF, BF, pieces, item code and direction as FrmOutboundCreate derives them per center, with
+    ''' the named check box ticked. A partial unit with LF left at "--" takes the LF of its pieces;
+    ''' a ply left at "--" (B44 asks for it) adds no ply.
+    ''' </summary>
     <Theory>
-    <InlineData("B42", False, "Out|240|80||POP1FGEL40008|240 BF", "Width:=4", "Pieces:=30", "LF:=240")>
-    <InlineData("B43", False, "Out|240|80||POP1FGEL40008|80 LF", "Width:=4", "LF:=240")>
-    <InlineData("EJ Ripsaw", True, "Id|255|85|30|POP1FGEL40008EP|255 BF", "Width:=4", "Pieces:=30", "Avg Length:=8.5")>
-    Public Sub CreateOutbound_derives_the_label_per_machine_center(center As String, edgePrep As Boolean, expected As String, ParamArray entries As String())
+    <InlineData("B42", "", "Out|240|80||POP1FGEL40008|240 BF", "Width:=4", "Pieces:=30", "LF:=240")>
+    <InlineData("B43", "", "Out|240|80||POP1FGEL40008|80 LF", "Width:=4", "LF:=240")>
+    <InlineData("EJ Ripsaw", "chkEdgePrep", "Id|255|85|30|POP1FGEL40008EP|255 BF", "Width:=4", "Pieces:=30", "Avg Length:=8.5")>
+    <InlineData("B42", "chkPartial", "Out|240|80|30|POP44FAS from Tile|240 BF", "Width:=4", "Pieces:=30", "Avg Length:=8")>
+    <InlineData("B44", "", "Out|240|80||POP1FGEL40008|240 BF", "Width:=4", "LF:=240")>
+    Public Sub CreateOutbound_derives_the_label_per_machine_center(center As String, check As String, expected As String, ParamArray entries As String())
         Using station As New TestStation(center)
             Dim form = StartAndScan(station, "100201")
-            Dim tile = CreateOutbound(form, Sub(f) TestStation.Find(Of CheckBox)(f, "chkEdgePrep").Checked = edgePrep, entries)
+            Dim tile = CreateOutbound(form, Sub(f) If check <> "" Then TestStation.Find(Of CheckBox)(f, check).Checked = True, entries)
             Dim label As VelvalinLabel = tile.Tag
             Assert.Equal(expected, String.Join("|", label.Direction, label.LF, label.BF, label.PC, label.ItemCode, tile.Elements(1).Text))
+        End Using
+    End Sub
+
+    ''' <summary>A six-digit unit that is no purchased lot fills the dialog with no other lot's details.</summary>
+    <Fact>
+    Public Sub CreateOutbound_looks_up_no_other_lot_for_a_six_digit_unit()
+        Using station As New TestStation("B42")
+            Dim form = StartAndScan(station, "100203")
+            Dim label As VelvalinLabel = CreateOutbound(form, "Width:=4", "LF:=240").Tag
+            Assert.Equal("1", label.Thickness) ' the ticket's, not lot 00203's "2"
         End Using
     End Sub
 
@@ -172,6 +188,18 @@ Public Class LabelJobsTests
             Next
             Assert.Equal({"100204", "100205", "100206"}, form.tgOutbound.Items.Select(Function(t) t.Elements(0).Text))
             Assert.Equal({"Id", "Out", "Id"}, {"100204", "100205", "100206"}.Select(Function(n) CoreData(station)("Tickets").Single(Function(t) t("LabelNum").ToString() = n)("Direction").ToString()))
+        End Using
+    End Sub
+
+    ''' <summary>An IB label drawing on two units lowers the input by all it drew.</summary>
+    <Fact>
+    Public Sub An_IB_label_lowers_the_input_by_the_material_it_draws()
+        Using station As New TestStation("B42")
+            Dim form = StartAndScan(station, "100201", "100202") ' 400 and 300
+            form.AddOutboundTile("500 BF", New VelvalinLabel With {.Direction = "Out", .ItemCode = "POP1X4IB", .LF = "1500", .BF = "500"}, False)
+            TestStation.WithDialogs(Sub() form.tgOutbound.Items.Single().PerformItemClick(), TestStation.Click("btnOk"))
+            Assert.Equal(200, form.MaterialAmtLeft)
+            Assert.Equal(200.0, form.TotalInput)
         End Using
     End Sub
 
@@ -254,6 +282,7 @@ Public Class LabelJobsTests
                       prepare(f)
                       FillGrid(f, entries)
                       TestStation.Find(Of Button)(f, "btnCreate").PerformClick()
+                      f.Close() ' a refused unit leaves the dialog open: closed, the count below fails
                   End Sub))
         Assert.Equal(before + 1, form.tgOutbound.Items.Count)
         Return form.tgOutbound.Items.Last()

@@ -113,16 +113,43 @@ Public Class RunJobsTests
             Dim rows = form.dgvSummary.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value & "=" & r.Cells(1).Value).ToList()
             Assert.Contains("Prod Run=RUN 4", rows)
             Assert.Contains("Total BF Used=134", rows) ' input: the ticket's BF, as the center counts BF
-            Assert.Contains("Yield %=90%", rows) ' 120 of 134: B42 counts its unprinted labels' LF
+            Assert.Contains("Yield %=30%", rows) ' 40 of 134: B42 counts its unprinted labels' BF
             Dim run = Records(station).LatestRun("B42")
             Assert.Equal("Closed", run.Status)
             Assert.Equal(134.0, run.InputMaterial)
-            Assert.Equal(120.0, run.OutputMaterial)
+            Assert.Equal(40.0, run.OutputMaterial)
             Assert.Equal("/100201/", run.SavedInboundUnits)
             Assert.Equal(0, Records(station).GetUnit(100201).UnusedMaterialAmt)
 
             StartRun(station)
             Assert.Equal("Production Run RUN 5", form.lblProductionRun.Text)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A Pairmate run whose own close the Core refuses is reported; its units and its BreakDown
+    ''' partner run stay as they were.
+    ''' </summary>
+    <Fact>
+    Public Sub Ending_a_run_that_Core_refuses_to_close_reports_it_and_closes_nothing()
+        Using station As New TestStation()
+            StartRun(station)
+            Dim form = station.Form
+            Scan(form, "100201")
+            Dim data = Records(station)
+            Dim resp As CoreResponse = Nothing
+            data.Core.ProductionRunMaster_Insert(New ProductionRunMaster With {.ProdRun = "RUN 7", .MachineID = App.Configuration.MachineID, .MachineCenter = "BreakDown", .Status = "A"}, resp)
+            Dim run = CType(station.Field("_productionRun"), ProductionRunMaster)
+            run.MachineCenter = "Pairmate" ' Core holds no such Pairmate run: its update is refused
+            Dim messages As New List(Of String)
+            Try
+                TestStation.WithDialogs(Sub() form.btnEndProdRun.PerformClick(), TestStation.Click("btnYes"), Acknowledge(messages))
+            Finally
+                run.MachineCenter = "B42" ' so that closing the window saves the run
+            End Try
+            Assert.Contains("Unable to close production run", messages.Single())
+            Assert.Equal(400, data.GetUnit(100201).UnusedMaterialAmt)
+            Assert.Equal("A", data.LatestRun("BreakDown").Status)
         End Using
     End Sub
 
@@ -267,6 +294,10 @@ Public Class RunJobsTests
             station.Invoke("LoadProductionRun")
             Assert.Equal("RUN 2", data.LatestRun("B43").ProdRun)
             Assert.Equal("Production Run RUN 2", station.Form.lblProductionRun.Text)
+            ' The latest run is a closed one whose name holds no number.
+            data.Core.ProductionRunMaster_Insert(New ProductionRunMaster With {.ProdRun = "FIRST", .MachineID = App.Configuration.MachineID, .MachineCenter = "B43", .Status = "Closed"}, resp)
+            station.Invoke("LoadProductionRun")
+            Assert.Equal("Production Run RUN 1", station.Form.lblProductionRun.Text)
         End Using
     End Sub
 

@@ -19,7 +19,7 @@ Public Class TreeOptionsTests
             form.btnMenu.PerformClick()
             form.mnuTreeViewer.PerformClick()
             Assert.Same(form.tbpTreeViewer, form.TabControlMain.SelectedTabPage)
-            Assert.Equal({"", "B42", "B43", "EJ Ripsaw"}, form.cbOutputProcess.Items.Cast(Of String)())
+            Assert.Equal({"", "B42", "B43", "EJ Ripsaw", "B44"}, form.cbOutputProcess.Items.Cast(Of String)())
 
             ' A scan while the tree page shows only fills the ticket box.
             Using scanner As New TcpClient()
