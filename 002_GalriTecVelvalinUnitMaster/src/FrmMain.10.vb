@@ -58,7 +58,7 @@ Partial Public Class FrmMain
         Try
 
             If input.Length = 5 OrElse input.Length = 6 Then
-                If IsNumeric(input) Then
+                If input.All(AddressOf Char.IsDigit) Then
                     Return True
                 End If
             End If

@@ -63,17 +63,18 @@ Partial Public Class FrmMain
     ''' <returns></returns>
     Private Function PingHost(ByVal ip As String) As Boolean
         Try
-            Dim myPing As New Ping
-            Dim reply As PingReply
-            ' This blocks the calling thread for up to 5000 ms when the host does not answer. A
-            ' blank or malformed address throws, the catch below shows the message, and the
-            ' function returns False.
-            reply = myPing.Send(ip.Trim, 5000)
-            If reply.Status = IPStatus.Success Then
-                Return True
-            Else
-                Return False
-            End If
+            Using myPing As New Ping
+                Dim reply As PingReply
+                ' This blocks the calling thread for up to 5000 ms when the host does not answer. A
+                ' blank or malformed address throws, the catch below shows the message, and the
+                ' function returns False.
+                reply = myPing.Send(ip.Trim, 5000)
+                If reply.Status = IPStatus.Success Then
+                    Return True
+                Else
+                    Return False
+                End If
+            End Using
         Catch ex As Exception
             ' The caption is the same for every exception, including a bad address format as well
             ' as an empty one.
@@ -102,7 +103,7 @@ Partial Public Class FrmMain
                 ' back to the configuration, so later starts reuse that choice.
                 If App.Configuration.MachineCenter = "" Then
                     Dim xyz As New Random
-                    Dim choice As Integer = xyz.Next(0, _machineCenters.Count - 1)
+                    Dim choice As Integer = xyz.Next(0, _machineCenters.Count)
                     App.Configuration.MachineCenter = _machineCenters(choice).MachineCode
                     App.Configuration.Write()
                 End If

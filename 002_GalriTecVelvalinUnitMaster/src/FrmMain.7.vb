@@ -531,7 +531,7 @@ Partial Public Class FrmMain
                     Return
                 End If
 
-                BigMessageBox.Show("No Ticket found with label number " + CurrentLabelNum.ToString + vbCrLf + ticketlogResponse.ErrMsg, "Error", MessageBoxButtons.OK, MessageBoxIcon.None, MessageBoxDefaultButton.Button1, 0)
+                BigMessageBox.Show("No Ticket found with label number " + tempLabelNum.ToString + vbCrLf + ticketlogResponse.ErrMsg, "Error", MessageBoxButtons.OK, MessageBoxIcon.None, MessageBoxDefaultButton.Button1, 0)
             End If
 
         Catch ex As Exception

@@ -281,6 +281,8 @@ Partial Public Class FrmMain
     Private Sub ConnectCore(ByVal ipAddress As String)
         Try
             If _coreClient IsNot Nothing Then
+                RemoveHandler _coreClient.ConnectionStatusChanged, AddressOf Me.OnConnectionStatusChanged
+                RemoveHandler _coreClient.AuthenticationChanged, AddressOf Me.OnAuthenticationChanged
                 ' first clean up the existing core connection
                 _coreClient.Shutdown()
                 ' This gives the old client 500 ms to stop before a new one is created.
@@ -425,9 +427,9 @@ Partial Public Class FrmMain
                 Exit Function
             End If
 
-            ' Example: 1 of 3 gives "33%". The "#" format prints nothing for 0, so a part of 0
-            ' gives "%". On an exception the function returns Nothing.
-            GetPercentageString = ((part / total) * 100).ToString("#") & "%"
+            ' Example: 1 of 3 gives "33%", and a part of 0 gives "0%". On an exception the
+            ' function returns Nothing.
+            GetPercentageString = ((part / total) * 100).ToString("0") & "%"
         Catch ex As Exception
             AppLogger.LogMsg(LogLevel.Errors, "Exception: ""{0}""", ex.Message)
         End Try

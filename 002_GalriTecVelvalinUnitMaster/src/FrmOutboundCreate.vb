@@ -551,8 +551,8 @@ Public Class FrmOutboundCreate
             ' and the form stays open.
             If MachineCenterInfo.OutputQuantityUnit = "SQFT" Or MachineCenterInfo.OutputQuantityUnit = "BF" Then
                 If mFrmMain.mPly <> "" AndAlso mFrmMain.mPly <> "--" AndAlso (mFrmMain.MaterialAmtLeft < CurrentLabel.LF And (MachineCenterInfo.MachineCode = "EJ Table Saw" Or MachineCenterInfo.MachineCode = "EJ Table Saw B")) Then
-                    BigMessageBox.Show("There is " & mFrmMain.MaterialAmtLeft.ToString & " " & MachineCenterInfo.InputQuantityUnit & " left, you need " & (CurrentLabel.LF * mFrmMain.mPly).ToString & " " & MachineCenterInfo.InputQuantityUnit, "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, 0)
-                    AppLogger.LogMsg(LogLevel.Warning, "There is " & mFrmMain.MaterialAmtLeft.ToString & " " & MachineCenterInfo.InputQuantityUnit & " left, if you use " & (CurrentLabel.LF * mFrmMain.mPly).ToString & " " & MachineCenterInfo.InputQuantityUnit)
+                    BigMessageBox.Show("There is " & mFrmMain.MaterialAmtLeft.ToString & " " & MachineCenterInfo.InputQuantityUnit & " left, you need " & CurrentLabel.LF & " " & MachineCenterInfo.InputQuantityUnit, "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, 0)
+                    AppLogger.LogMsg(LogLevel.Warning, "There is " & mFrmMain.MaterialAmtLeft.ToString & " " & MachineCenterInfo.InputQuantityUnit & " left, if you use " & CurrentLabel.LF & " " & MachineCenterInfo.InputQuantityUnit)
                     Exit Sub
                 ElseIf mFrmMain.MaterialAmtLeft < CurrentLabel.LF And MachineCenterInfo.MachineCode.Contains("Ripsaw") = False Then
                     BigMessageBox.Show("There is " & mFrmMain.MaterialAmtLeft.ToString & " " & MachineCenterInfo.InputQuantityUnit & " left, you need " & CurrentLabel.LF & " " & MachineCenterInfo.InputQuantityUnit, "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, 0)

@@ -214,7 +214,7 @@ Public Class RunJobsTests
     <InlineData(1, 3, "33%")>
     <InlineData(650, 700, "93%")>
     <InlineData(5, 0, "0%")>
-    <InlineData(0, 5, "%")>
+    <InlineData(0, 5, "0%")>
     Public Sub GetPercentageString_gives_whole_percents(part As Integer, total As Integer, expected As String)
         Using form As New FrmMain()
             Assert.Equal(expected, form.GetPercentageString(part, total))
