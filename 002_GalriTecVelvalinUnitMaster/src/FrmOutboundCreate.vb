@@ -550,7 +550,7 @@ Public Class FrmOutboundCreate
             ' the label BF. Any other output unit skips both branches, so nothing is handed over
             ' and the form stays open.
             If MachineCenterInfo.OutputQuantityUnit = "SQFT" Or MachineCenterInfo.OutputQuantityUnit = "BF" Then
-                If mFrmMain.mPly <> "" AndAlso mFrmMain.mPly <> "--" AndAlso (mFrmMain.MaterialAmtLeft < CurrentLabel.LF And (MachineCenterInfo.MachineCode = "EJ Table Saw" Or MachineCenterInfo.MachineCode = "EJ Table Saw B")) Then
+                If mFrmMain.mPly <> "" AndAlso (mFrmMain.MaterialAmtLeft < CurrentLabel.LF And (MachineCenterInfo.MachineCode = "EJ Table Saw" Or MachineCenterInfo.MachineCode = "EJ Table Saw B")) Then
                     BigMessageBox.Show("There is " & mFrmMain.MaterialAmtLeft.ToString & " " & MachineCenterInfo.InputQuantityUnit & " left, you need " & CurrentLabel.LF & " " & MachineCenterInfo.InputQuantityUnit, "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, 0)
                     AppLogger.LogMsg(LogLevel.Warning, "There is " & mFrmMain.MaterialAmtLeft.ToString & " " & MachineCenterInfo.InputQuantityUnit & " left, if you use " & CurrentLabel.LF & " " & MachineCenterInfo.InputQuantityUnit)
                     Exit Sub
