@@ -436,7 +436,8 @@ Partial Public Class FrmMain
                     VelvalinTicket.WorkCenter = mMachineCenter.MachineCode
 
                     ' Only LF, TOTAL_LF and BF output units add a tile, with the remaining amount
-                    ' written to the field that matches the unit.
+                    ' written to the field that matches the unit. Any other unit adds no tile and
+                    ' clicks none.
                     If mMachineCenter.OutputQuantityUnit = "LF" Or mMachineCenter.OutputQuantityUnit = "TOTAL_LF" Then
 
                         VelvalinTicket.LF = MaterialAmtLeft.ToString
@@ -447,6 +448,8 @@ Partial Public Class FrmMain
                         VelvalinTicket.BF = MaterialAmtLeft.ToString
                         AddOutboundTile(VelvalinTicket.BF & " " & mMachineCenter.OutputQuantityUnit, VelvalinTicket, False)
 
+                    Else
+                        Exit Sub
                     End If
 
                     ' The flag is True only while this programmatic click on the last outbound

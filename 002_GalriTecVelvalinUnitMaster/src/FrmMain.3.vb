@@ -308,9 +308,9 @@ Partial Public Class FrmMain
 
 
             Dim deleteLabel As VelvalinLabel = Nothing
-            ' The label is looked up in PrintQueue only, and the last match wins. If it is no
-            ' longer queued, deleteLabel stays Nothing for both removals.
-            For Each label In PrintQueue
+            ' The label is looked up in OutboundBackupList, which holds every tile's label, queued
+            ' or printed, and the last match wins. A printed label is no longer in PrintQueue.
+            For Each label In OutboundBackupList
                 If label.LabelNum = title Then
                     deleteLabel = label
                 End If

@@ -375,7 +375,7 @@ Partial Public Class FrmMain
                         TotalInput = 0.0
                         TotalOutput = 0.0
                         TotalDisplayedOutput = 0.0
-                        lblUMUsed.Text = "Total Used: " & mMachineCenter.InputQuantityUnit
+                        lblUMAvailable.Text = "Available Material (Lifts):  " & MaterialAmtLeft.ToString & " " & mMachineCenter.InputQuantityUnit
                         lblUMUsed.Text = "Total Used: " & mMachineCenter.OutputQuantityUnit
 
                         ' Stored as 12-hour clock text, not as a Date.

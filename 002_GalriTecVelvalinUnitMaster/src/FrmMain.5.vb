@@ -143,10 +143,17 @@ Partial Public Class FrmMain
                                     unit.UnusedMaterialAmt = CInt(ticketLog.TicketResponse.BF)
                                 End If
                             End If
+                            If ticketLog.TicketResponse IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(ticketLog.TicketResponse.Ply) AndAlso (mMachineCenter.MachineCode <> AppStrings.StringLookup.GetString(4780) And mMachineCenter.MachineCode <> AppStrings.StringLookup.GetString(4788)) Then
+                                ' Ply is the number before the first lookup 6244 separator. If the
+                                ' separator is absent, Substring throws and the outer Catch leaves
+                                ' the unit unregistered, with no totals changed. CInt rounds the
+                                ' quotient, so 100 / 3 gives 33.
+                                Dim ply As Integer = CInt(ticketLog.TicketResponse.Ply.Substring(0, ticketLog.TicketResponse.Ply.IndexOf(AppStrings.StringLookup.GetString(6244))))
+                                unit.UnusedMaterialAmt = CInt(unit.UnusedMaterialAmt / ply)
+                            End If
                             ' TotalInput takes the ticket's full figure in the machine's input
-                            ' unit, and it is added before the ply division below. MaterialAmtLeft
-                            ' is added after that division, so the two totals can differ for the
-                            ' same unit.
+                            ' unit, undivided by the ply above. MaterialAmtLeft takes the divided
+                            ' amount, so the two totals can differ for the same unit.
                             If ticketLog.TicketResponse IsNot Nothing Then
                                 If mMachineCenter.InputQuantityUnit = AppStrings.StringLookup.GetString(3970) Then
                                     TotalInput += CDbl(ticketLog.TicketResponse.BF)
@@ -155,14 +162,6 @@ Partial Public Class FrmMain
                                 End If
                             Else
                                 TotalInput += unit.UnusedMaterialAmt
-                            End If
-                            If ticketLog.TicketResponse IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(ticketLog.TicketResponse.Ply) AndAlso (mMachineCenter.MachineCode <> AppStrings.StringLookup.GetString(4780) And mMachineCenter.MachineCode <> AppStrings.StringLookup.GetString(4788)) Then
-                                ' Ply is the number before the first lookup 6244 separator. If the
-                                ' separator is absent, Substring throws and the outer Catch leaves
-                                ' the unit unregistered. CInt rounds the quotient, so 100 / 3
-                                ' gives 33.
-                                Dim ply As Integer = CInt(ticketLog.TicketResponse.Ply.Substring(0, ticketLog.TicketResponse.Ply.IndexOf(AppStrings.StringLookup.GetString(6244))))
-                                unit.UnusedMaterialAmt = CInt(unit.UnusedMaterialAmt / ply)
                             End If
                             AddInboundTile(unitNumber, unit.UnusedMaterialAmt.ToString() & AppStrings.StringLookup.GetString(6244) & mMachineCenter.InputQuantityUnit)
                             ' This list is what ProcessScannedUnit searches for duplicates, so a

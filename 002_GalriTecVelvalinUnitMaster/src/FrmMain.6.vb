@@ -30,9 +30,9 @@ Partial Public Class FrmMain
                 End If
             End If
             If connected Then
-                If Not lblBarcodeStatus.Text = "Connected" Then ActivityLogger.Log("QxXiFaBuS5")
+                If Not lblBarcodeStatus.Text = "Scanner Connected" Then ActivityLogger.Log("QxXiFaBuS5")
             Else
-                If Not lblBarcodeStatus.Text = "Disconnected" Then ActivityLogger.Log("F7QiQEcfwW")
+                If Not lblBarcodeStatus.Text = "Scanner Disconnected" Then ActivityLogger.Log("F7QiQEcfwW")
             End If
             Dim statusText As String = String.Format("Scanner {0}", If(connected, "Connected", "Disconnected"))
             lblBarcodeStatus.Text = statusText

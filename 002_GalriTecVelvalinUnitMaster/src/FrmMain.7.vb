@@ -279,7 +279,7 @@ Partial Public Class FrmMain
                                     End If
                                 End If
 
-                                If Fg.UnusedMaterialAmt > tempLabelNum Then
+                                If Fg.UnusedMaterialAmt >= tempLabelNum Then
                                     Exit For
                                 End If
                                 tempLabelNum -= Fg.UnusedMaterialAmt

@@ -630,9 +630,10 @@ Public Class FrmOutboundCreate
         ' IF CHECKS TRUE IN EDIT MODE THAT IS DONE THROUGH BUTTON DISABLE AND ALLOW FG FRM TO OPEN
         If chkFG.Checked Then
             btnEditFGData.Visible = True
+            ' Both are unchecked before either is disabled: unchecking one re-enables the other.
             chkEdgePrep.Checked = False
-            chkEdgePrep.Enabled = False
             chkFIL.Checked = False
+            chkEdgePrep.Enabled = False
             chkFIL.Enabled = False
 
             For Each row As DataGridViewRow In dgvInputs.Rows
