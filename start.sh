@@ -12,4 +12,4 @@ mono stubs/ZebraPrinter/bin/Debug/net48/ZebraPrinter.exe 9100 "$data/labels" &
 printer=$!
 trap 'kill $core $printer 2>/dev/null || true' EXIT
 sleep 2
-MONO_IOMAP=all mono 002_GalriTecVelvalinUnitMaster/src/bin/Debug/net48/GalriTecVelvalinUnitMaster.exe
+MONO_IOMAP=all mono src/GalriTec.Velvalin.UnitMaster/bin/Debug/net48/GalriTecVelvalinUnitMaster.exe
