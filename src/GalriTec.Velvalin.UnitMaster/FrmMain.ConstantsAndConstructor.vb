@@ -16,13 +16,13 @@ Partial Public Class FrmMain
 
 #Region "Status texts"
 
-    ' LoadProductionRun starts a new run when the latest one carries SQLLib_OpenStatus, which is
-    ' the status End Production Run writes; a run it inserts carries SQLLib_ClosedStatus, which it
+    ' LoadProductionRun starts a new run when the latest one carries RUN_STATUS_CLOSED, which is
+    ' the status End Production Run writes; a run it inserts carries RUN_STATUS_ACTIVE, which it
     ' then reuses.
-    Public Const SQLLib_OpenStatus As String = "Closed"
-    Public Const SQLLib_ClosedStatus As String = "Active"
-    Public Const SQLLib_SavedStatus As String = "INBOUND UNIT MASTERS:"
-    Public Const SQLLib_SelectedStatus As String = "OUTBOUND LABELS:"
+    Public Const RUN_STATUS_CLOSED As String = "Closed"
+    Public Const RUN_STATUS_ACTIVE As String = "Active"
+    Public Const TITLE_INBOUND_UNIT_MASTERS As String = "INBOUND UNIT MASTERS:"
+    Public Const TITLE_OUTBOUND_LABELS As String = "OUTBOUND LABELS:"
 
     Public Const LOG_MSG_GET_OUTBOUND_LABEL_NUM_ERROR As String = "Unable to get the next label number. {0}"
     Public Const LOG_MSG_INSERT_UNITMASTER_ERROR As String = "Unable to insert the unit master."

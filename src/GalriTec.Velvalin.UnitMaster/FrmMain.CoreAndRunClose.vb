@@ -278,7 +278,7 @@ Partial Public Class FrmMain
         End Try
     End Sub
 
-    Private Sub ConnectCore(ByVal ipAddress As String)
+    Private Sub ConnectCore(ByVal clientId As String)
         Try
             If _coreClient IsNot Nothing Then
                 RemoveHandler _coreClient.ConnectionStatusChanged, AddressOf Me.OnConnectionStatusChanged
@@ -289,7 +289,7 @@ Partial Public Class FrmMain
                 Thread.Sleep(500)
                 _coreClient = Nothing
             End If
-            _coreClient = New CoreClientControl(App.Configuration.CoreEndPointName, ipAddress)
+            _coreClient = New CoreClientControl(App.Configuration.CoreEndPointName, clientId)
             AddHandler _coreClient.ConnectionStatusChanged, AddressOf Me.OnConnectionStatusChanged
             AddHandler _coreClient.AuthenticationChanged, AddressOf Me.OnAuthenticationChanged
 

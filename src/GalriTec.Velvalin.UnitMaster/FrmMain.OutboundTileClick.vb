@@ -332,7 +332,7 @@ Partial Public Class FrmMain
 
                                 ' This is cleared before consumption, so the average below only
                                 ' counts values added after this point.
-                                _quantities = New List(Of Decimal)
+                                _drawnUnitCosts = New List(Of Decimal)
 
 
                                 Dim OutboundFGDetails As Boolean = False
@@ -381,7 +381,7 @@ Partial Public Class FrmMain
                                     ConsumeInboundMaterial(True, ticketForm.mVelvalinLabel.LF, Nothing, OutboundFGDetails)
                                 End If
 
-                                ' The IB cost is the plain average of _quantities, and the total
+                                ' The IB cost is the plain average of _drawnUnitCosts, and the total
                                 ' is that average times the unused amount. For example, 2.10 and
                                 ' 2.30 give 2.20, and 400 units give 880. A zero sum leaves the
                                 ' cost at 0. A failed update is only reported, and the click
@@ -389,13 +389,13 @@ Partial Public Class FrmMain
                                 If OutboundFGDetails Then
                                     Dim totaloutboundCost As Decimal = 0D
 
-                                    For Each decTotalFGCost In _quantities
-                                        totaloutboundCost += decTotalFGCost
+                                    For Each unitCost In _drawnUnitCosts
+                                        totaloutboundCost += unitCost
 
                                     Next
                                     If totaloutboundCost <> 0 Then
-                                        If _quantities.Count > 0 Then
-                                            totaloutboundCost /= _quantities.Count
+                                        If _drawnUnitCosts.Count > 0 Then
+                                            totaloutboundCost /= _drawnUnitCosts.Count
 
                                         End If
                                     End If

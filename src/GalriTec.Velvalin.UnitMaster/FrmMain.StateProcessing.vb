@@ -139,12 +139,12 @@ Partial Public Class FrmMain
             _coreClient.ProductionRunMaster_GetByMachineCenterAndMachineID(App.Configuration.MachineCenter, App.Configuration.MachineID, resp)
 
             ' The latest run for this center and machine is reused only when its status differs
-            ' from SQLLib_OpenStatus and its machine center still matches the configuration.
+            ' from RUN_STATUS_CLOSED and its machine center still matches the configuration.
             ' Otherwise a new run is built and inserted below.
             If Not resp.IsError AndAlso
                         resp.ProductionRunList IsNot Nothing AndAlso
                         resp.ProductionRunList.Count > 0 AndAlso
-                        resp.ProductionRunList(0).Status <> SQLLib_OpenStatus AndAlso
+                        resp.ProductionRunList(0).Status <> RUN_STATUS_CLOSED AndAlso
                         resp.ProductionRunList(0).MachineCenter = App.Configuration.MachineCenter Then
 
                 'grab the last production run and open it
@@ -171,7 +171,7 @@ Partial Public Class FrmMain
                                 .OutboundUnits = "",
                                 .OpenDate = DateTime.Now,
                                 .CloseDate = Nothing,
-                                .Status = SQLLib_ClosedStatus,
+                                .Status = RUN_STATUS_ACTIVE,
                                 .InputMaterial = 0,
                                 .OutputMaterial = 0,
                                 .SavedInboundUnits = "",
@@ -193,7 +193,7 @@ Partial Public Class FrmMain
                                 .OutboundUnits = "",
                                 .OpenDate = DateTime.Now,
                                 .CloseDate = Nothing,
-                                .Status = SQLLib_ClosedStatus,
+                                .Status = RUN_STATUS_ACTIVE,
                                 .InputMaterial = 0,
                                 .OutputMaterial = 0,
                                 .SavedInboundUnits = "",
@@ -362,8 +362,8 @@ Partial Public Class FrmMain
                         mLengths = ""
                         mInput = ""
 
-                        lblInboundUnits.Text = SQLLib_SavedStatus
-                        lblOutboundUnits.Text = SQLLib_SelectedStatus
+                        lblInboundUnits.Text = TITLE_INBOUND_UNIT_MASTERS
+                        lblOutboundUnits.Text = TITLE_OUTBOUND_LABELS
 
                         lblProductionRun.Visible = True
                         lblSummary.Visible = False
@@ -513,12 +513,12 @@ Partial Public Class FrmMain
                     Me.BeginInvoke(New PrinterControl.StatusChangeDelegate(AddressOf StatusChanged), ctrl, prevState)
                 Else
                     ' When the printer leaves Idle, its serial number and MAC are read and passed
-                    ' to ConnectCore as "serial : MAC". _statusMessage and _lastBarcode keep those
+                    ' to ConnectCore as "serial : MAC". _printerSerialNbr and _printerMAC keep those
                     ' two values afterwards.
                     If prevState = PrinterControl.CtrlState.Idle Then
-                        _statusMessage = _printerControl.PrinterSerialNbr
-                        _lastBarcode = _printerControl.PrinterMAC
-                        ConnectCore(_statusMessage & " : " & _lastBarcode)
+                        _printerSerialNbr = _printerControl.PrinterSerialNbr
+                        _printerMAC = _printerControl.PrinterMAC
+                        ConnectCore(_printerSerialNbr & " : " & _printerMAC)
                     End If
                 End If
             Catch ex As Exception

@@ -186,7 +186,7 @@ Partial Public Class FrmMain
                         umitem.UnusedMaterialAmt -= updateAmt
                         If updateCore Then
                             umitem.TotalMaterialCost = umitem.UMCost * umitem.UnusedMaterialAmt
-                            _quantities.Add(umitem.UMCost)
+                            _drawnUnitCosts.Add(umitem.UMCost)
                             TotalInput -= updateAmt
                         End If
                         If mMachineCenter.MachineCode = "SLOT BR" Or mMachineCenter.MachineCode = "SLOT CE" Then
@@ -207,7 +207,7 @@ Partial Public Class FrmMain
                         umitem.UnusedMaterialAmt = 0
                         If updateCore Then
                             umitem.TotalMaterialCost = umitem.UMCost * umitem.UnusedMaterialAmt
-                            _quantities.Add(umitem.UMCost)
+                            _drawnUnitCosts.Add(umitem.UMCost)
                         End If
                         If clickedTile IsNot Nothing Then
                             SaveUnitMaster(umitem, 0, clickedTile)

@@ -88,8 +88,8 @@ Partial Public Class FrmMain
     Dim _productionRun As ProductionRunMaster
     'Record for current actively scanned inbound units
     Dim _unitMasters As List(Of RenleTro.Velvalin.Core.UnitMaster)
-    Dim _statusMessage As String
-    Dim _lastBarcode As String
+    Dim _printerSerialNbr As String
+    Dim _printerMAC As String
     Dim CurrentState As SysState
     Dim _previousState As SysState
     ''' <summary>
@@ -118,7 +118,7 @@ Partial Public Class FrmMain
     ''' </summary>
     Dim OutboundUnitCodes As List(Of String)
     Dim InboundUnitCodes As List(Of String)
-    Dim _quantities As List(Of Decimal) 'Counts
+    Dim _drawnUnitCosts As List(Of Decimal) 'UMCost of each unit master the material is drawn from
 
     Public mThickness As String
     Public mGrade As String
