@@ -41,25 +41,25 @@ Partial Public Class FrmMain
 
                 AppLogger.LogMsg(LogLevel.Informational, $"Total Material Cost = {TotalMaterialCost}")
 
-                For Each outboundUM As String In InboundUnitCodes
+                For Each unitCode As String In InboundUnitCodes
 
                     ' An all-zero code becomes an empty string here, CLng then throws, and the
                     ' whole cost update stops.
-                    outboundUM = outboundUM.ToString.TrimStart("0")
+                    unitCode = unitCode.ToString.TrimStart("0")
 
-                    AppLogger.LogMsg(LogLevel.Informational, $"Fetching Outbound UnitMaster {outboundUM}")
+                    AppLogger.LogMsg(LogLevel.Informational, $"Fetching Outbound UnitMaster {unitCode}")
                     Dim coreResponse As CoreUnitMasterResponse = Nothing
                     ' The same number is passed as both the inbound and the outbound unit.
-                    If _coreClient.UnitMaster_GetByInboundAndOutboundUnit(CLng(outboundUM), CLng(outboundUM), coreResponse) AndAlso Not coreResponse.IsError Then
+                    If _coreClient.UnitMaster_GetByInboundAndOutboundUnit(CLng(unitCode), CLng(unitCode), coreResponse) AndAlso Not coreResponse.IsError Then
                         If coreResponse.UnitMasterList IsNot Nothing AndAlso coreResponse.UnitMasterList.Count > 0 Then
                             ' Only the first matching UnitMaster is costed.
                             tempOutboundUM = coreResponse.UnitMasterList(0)
                             openOutboundUnitMasters.Add(tempOutboundUM)
                         Else
-                            AppLogger.LogMsg(LogLevel.Informational, $"No UnitMasters found for Outbound Unit {outboundUM}")
+                            AppLogger.LogMsg(LogLevel.Informational, $"No UnitMasters found for Outbound Unit {unitCode}")
                         End If
                     Else
-                        AppLogger.LogMsg(LogLevel.Informational, $"Failed to fetch UnitMaster for Inbound Unit {outboundUM}: {coreResponse?.ErrMsg}")
+                        AppLogger.LogMsg(LogLevel.Informational, $"Failed to fetch UnitMaster for Inbound Unit {unitCode}: {coreResponse?.ErrMsg}")
                     End If
                 Next
 
@@ -206,17 +206,17 @@ Partial Public Class FrmMain
                                 ' The partner run is closed only when this run's own update succeeded
                                 ' and the first run returned for this MachineID is not already Closed.
                                 If Not coreProductionResponse.ProductionRunList(0).Status = "Closed" Then
-                                    Dim tempProdRun As ProductionRunMaster = coreProductionResponse.ProductionRunList(0)
+                                    Dim partnerRun As ProductionRunMaster = coreProductionResponse.ProductionRunList(0)
                                     ' This is reset so that the check after the pairing block
                                     ' reports the partner update, not this run's update.
                                     coreResponse = Nothing
-                                    tempProdRun.InboundUnits = ""
-                                    tempProdRun.OutboundUnits = ""
-                                    tempProdRun.CloseDate = Date.Now
-                                    tempProdRun.Status = "Closed"
-                                    tempProdRun.TimeStamp = Date.Now
+                                    partnerRun.InboundUnits = ""
+                                    partnerRun.OutboundUnits = ""
+                                    partnerRun.CloseDate = Date.Now
+                                    partnerRun.Status = "Closed"
+                                    partnerRun.TimeStamp = Date.Now
 
-                                    _coreClient.ProductionRunMaster_Update(tempProdRun, coreResponse)
+                                    _coreClient.ProductionRunMaster_Update(partnerRun, coreResponse)
                                 End If
                             End If
                         End If
@@ -230,15 +230,15 @@ Partial Public Class FrmMain
                         If coreProductionResponse.ProductionRunList IsNot Nothing Then
                             If Not coreProductionResponse.ProductionRunList.Count = 0 Then
                                 If Not coreProductionResponse.ProductionRunList(0).Status = "Closed" Then
-                                    Dim tempProdRun As ProductionRunMaster = coreProductionResponse.ProductionRunList(0)
+                                    Dim partnerRun As ProductionRunMaster = coreProductionResponse.ProductionRunList(0)
                                     coreResponse = Nothing
-                                    tempProdRun.InboundUnits = ""
-                                    tempProdRun.OutboundUnits = ""
-                                    tempProdRun.CloseDate = Date.Now
-                                    tempProdRun.Status = "Closed"
-                                    tempProdRun.TimeStamp = Date.Now
+                                    partnerRun.InboundUnits = ""
+                                    partnerRun.OutboundUnits = ""
+                                    partnerRun.CloseDate = Date.Now
+                                    partnerRun.Status = "Closed"
+                                    partnerRun.TimeStamp = Date.Now
 
-                                    _coreClient.ProductionRunMaster_Update(tempProdRun, coreResponse)
+                                    _coreClient.ProductionRunMaster_Update(partnerRun, coreResponse)
                                 End If
                             End If
                         End If

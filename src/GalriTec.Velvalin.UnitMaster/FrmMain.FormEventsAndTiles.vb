@@ -98,13 +98,13 @@ Partial Public Class FrmMain
 
         If Not OutboundUnitCodes Is Nothing Then
             If OutboundUnitCodes.Count > 0 Then
-                Dim strInbound As String
+                Dim strOutbound As String
 
                 For Each str As String In OutboundUnitCodes
-                    strInbound &= "," & str.ToString.TrimStart("0")
+                    strOutbound &= "," & str.ToString.TrimStart("0")
                 Next
 
-                OutboundUnits = strInbound & ","
+                OutboundUnits = strOutbound & ","
 
             Else
                 OutboundUnits = ""
@@ -338,10 +338,10 @@ Partial Public Class FrmMain
         ' if the cme app hangs, killing the scriptprocessor.exe does not stop it.
         ' the zebra cme browser is called cmebrowser.
         ' kill all cmebrowser instances without a window title, regardless of what process is calling it.
-        Dim p As Array = Process.GetProcessesByName("cmebrowser")
-        For Each tempp As Process In p
-            If tempp.MainWindowTitle = "" Then
-                tempp.Kill()
+        Dim browsers As Array = Process.GetProcessesByName("cmebrowser")
+        For Each browser As Process In browsers
+            If browser.MainWindowTitle = "" Then
+                browser.Kill()
             End If
         Next
 

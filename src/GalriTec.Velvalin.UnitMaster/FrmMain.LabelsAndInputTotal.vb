@@ -116,8 +116,8 @@ Partial Public Class FrmMain
                         ' This text is appended to ZPLString and formatted again by the final
                         ' String.Format, so a brace in Length, Pieces or LF makes that call throw
                         ' and the method return Nothing.
-                        Dim tmClean As String = String.Format(TEMPLATE_VelvalinFGDETAILSDATA, SafeReplace(LetterSizeStart), SafeReplace(det.Length), SafeReplace(LetterSizeEnd), SafeReplace(det.Pieces), SafeReplace(det.LF))
-                        ZPLString += "~" & tmClean
+                        Dim detailRow As String = String.Format(TEMPLATE_VelvalinFGDETAILSDATA, SafeReplace(LetterSizeStart), SafeReplace(det.Length), SafeReplace(LetterSizeEnd), SafeReplace(det.Pieces), SafeReplace(det.LF))
+                        ZPLString += "~" & detailRow
                         counter += 1
                         LetterSizeStart += 45
                         LetterSizeEnd += 45
@@ -135,11 +135,11 @@ Partial Public Class FrmMain
                         End If
                     Next
                 End If
-                Dim tmpRight = String.Format(TEMPLATE_VelvalinFGInBoxData, SafeReplace(VelvalinLabel.CountedBy), SafeReplace(VelvalinLabel.DateField), SafeReplace(VelvalinLabel.LabelNum),
+                Dim inBoxData = String.Format(TEMPLATE_VelvalinFGInBoxData, SafeReplace(VelvalinLabel.CountedBy), SafeReplace(VelvalinLabel.DateField), SafeReplace(VelvalinLabel.LabelNum),
                                              SafeReplace(CurrentPosStart), SafeReplace(CurrentPosEnd), SafeReplace(CurrentBarPosStart),
                                              SafeReplace(TrackingPosStart), SafeReplace(TrackingPosEnd), SafeReplace(TrackingBarPosStart),
                                              SafeReplace(DimensionPosStart))
-                ZPLString += "~" & tmpRight
+                ZPLString += "~" & inBoxData
 
                 Select Case VelvalinLabel.Type
                     Case "AFFIX"
@@ -189,17 +189,17 @@ Partial Public Class FrmMain
         End If
         ' The total is rebuilt from zero on every call.
         TotalInput = 0
-        For Each paddle As RenleTro.Velvalin.Core.UnitMaster In _unitMasters
+        For Each inboundUm As RenleTro.Velvalin.Core.UnitMaster In _unitMasters
             Dim ticket As CoreTicketLogResponse
             ' The label is tried as stored, then left-padded to 6 and to 5 characters; the first
             ' hit wins. For "123" the lookups are "123", "000123", "00123". PadLeft leaves longer
             ' labels unchanged, so a label of six or more characters is looked up three times
             ' under the same key.
-            If _coreClient.TicketLog_GetByLabelNum(paddle.InboundUnit, ticket) AndAlso ticket.TicketResponse IsNot Nothing Then
+            If _coreClient.TicketLog_GetByLabelNum(inboundUm.InboundUnit, ticket) AndAlso ticket.TicketResponse IsNot Nothing Then
                 ' VB's And binds tighter than Or, so this reads as: input unit is BF, or one of
                 ' the two named centers with BF material. Or does not short-circuit, so every
                 ' comparison runs.
-                If mMachineCenter.InputQuantityUnit = "BF" Or (mMachineCenter.MachineCode = "Shear Line" Or mMachineCenter.MachineCode = "Thursday Saw Charlie") And paddle.MaterialUM = "BF" Then
+                If mMachineCenter.InputQuantityUnit = "BF" Or (mMachineCenter.MachineCode = "Shear Line" Or mMachineCenter.MachineCode = "Thursday Saw Charlie") And inboundUm.MaterialUM = "BF" Then
                     TotalInput += CType(ticket.TicketResponse.BF, Double)
                 ElseIf Not String.IsNullOrWhiteSpace(ticket.TicketResponse.Ply) AndAlso (mMachineCenter.MachineCode = "Shear Line" Or mMachineCenter.MachineCode = "Thursday Saw Charlie") Then
                     ' Ply is read up to the first "P" and converted to Integer, e.g. "3P" with LF
@@ -210,8 +210,8 @@ Partial Public Class FrmMain
                 Else
                     TotalInput += CType(ticket.TicketResponse.LF, Double)
                 End If
-            ElseIf _coreClient.TicketLog_GetByLabelNum(paddle.InboundUnit.PadLeft(6, "0"c), ticket) AndAlso ticket.TicketResponse IsNot Nothing Then
-                If mMachineCenter.InputQuantityUnit = "BF" Or (mMachineCenter.MachineCode = "Shear Line" Or mMachineCenter.MachineCode = "Thursday Saw Charlie") And paddle.MaterialUM = "BF" Then
+            ElseIf _coreClient.TicketLog_GetByLabelNum(inboundUm.InboundUnit.PadLeft(6, "0"c), ticket) AndAlso ticket.TicketResponse IsNot Nothing Then
+                If mMachineCenter.InputQuantityUnit = "BF" Or (mMachineCenter.MachineCode = "Shear Line" Or mMachineCenter.MachineCode = "Thursday Saw Charlie") And inboundUm.MaterialUM = "BF" Then
                     TotalInput += CType(ticket.TicketResponse.BF, Double)
                 ElseIf Not String.IsNullOrWhiteSpace(ticket.TicketResponse.Ply) AndAlso (mMachineCenter.MachineCode = "Shear Line" Or mMachineCenter.MachineCode = "Thursday Saw Charlie") Then
                     Dim ply As Integer = ticket.TicketResponse.Ply.Substring(0, ticket.TicketResponse.Ply.IndexOf("P")) 'Have to convert to int or end up with a very large number 
@@ -219,8 +219,8 @@ Partial Public Class FrmMain
                 Else
                     TotalInput += CType(ticket.TicketResponse.LF, Double)
                 End If
-            ElseIf _coreClient.TicketLog_GetByLabelNum(paddle.InboundUnit.PadLeft(5, "0"c), ticket) AndAlso ticket.TicketResponse IsNot Nothing Then
-                If mMachineCenter.InputQuantityUnit = "BF" Or (mMachineCenter.MachineCode = "Shear Line" Or mMachineCenter.MachineCode = "Thursday Saw Charlie") And paddle.MaterialUM = "BF" Then
+            ElseIf _coreClient.TicketLog_GetByLabelNum(inboundUm.InboundUnit.PadLeft(5, "0"c), ticket) AndAlso ticket.TicketResponse IsNot Nothing Then
+                If mMachineCenter.InputQuantityUnit = "BF" Or (mMachineCenter.MachineCode = "Shear Line" Or mMachineCenter.MachineCode = "Thursday Saw Charlie") And inboundUm.MaterialUM = "BF" Then
                     TotalInput += CType(ticket.TicketResponse.BF, Double)
                 ElseIf Not String.IsNullOrWhiteSpace(ticket.TicketResponse.Ply) AndAlso (mMachineCenter.MachineCode = "Shear Line" Or mMachineCenter.MachineCode = "Thursday Saw Charlie") Then
                     Dim ply As Integer = ticket.TicketResponse.Ply.Substring(0, ticket.TicketResponse.Ply.IndexOf("P")) 'Have to convert to int or end up with a very large number 
@@ -232,28 +232,28 @@ Partial Public Class FrmMain
                 ' Labels absent from the ticket log fall back to the first Sage unit master
                 ' entry's received lot quantity, then to the unit's unused material amount.
                 Dim UnitDetail As CoreSageUnitMasterResponse = Nothing
-                If _coreClient.SageUnitMaster_GetByUnitID(paddle.InboundUnit, UnitDetail) AndAlso UnitDetail.SageUnitMasterList IsNot Nothing AndAlso UnitDetail.SageUnitMasterList.Count > 0 Then
+                If _coreClient.SageUnitMaster_GetByUnitID(inboundUm.InboundUnit, UnitDetail) AndAlso UnitDetail.SageUnitMasterList IsNot Nothing AndAlso UnitDetail.SageUnitMasterList.Count > 0 Then
                     TotalInput += Convert.ToDouble(UnitDetail.SageUnitMasterList(0).LotQtyReceived)
                 Else
                     'Still inbound since it is not in ticket log or SageUnitMaster
-                    TotalInput += paddle.UnusedMaterialAmt
+                    TotalInput += inboundUm.UnusedMaterialAmt
                 End If
             End If
         Next
 
         'Need to minus the outbounds
         For Each outbound As TileItem In Me.tgOutbound.Items
-            Dim l As String = outbound.Elements(0).Text
-            Dim tl As CoreTicketLogResponse
-            If Me._coreClient.TicketLog_GetByLabelNum(l, tl) AndAlso tl.TicketResponse IsNot Nothing Then
+            Dim labelNum As String = outbound.Elements(0).Text
+            Dim ticketLog As CoreTicketLogResponse
+            If Me._coreClient.TicketLog_GetByLabelNum(labelNum, ticketLog) AndAlso ticketLog.TicketResponse IsNot Nothing Then
                 ' Only ticket item codes ending in "FG" are subtracted, in BF when the center's
                 ' input unit is BF and in LF otherwise. An item code shorter than two characters
                 ' throws.
-                If tl.TicketResponse.ItemCode.Substring(tl.TicketResponse.ItemCode.Length - 2) = "FG" Then
+                If ticketLog.TicketResponse.ItemCode.Substring(ticketLog.TicketResponse.ItemCode.Length - 2) = "FG" Then
                     If mMachineCenter.InputQuantityUnit = "BF" Then
-                        TotalInput -= CType(tl.TicketResponse.BF, Double)
+                        TotalInput -= CType(ticketLog.TicketResponse.BF, Double)
                     Else
-                        TotalInput -= CType(tl.TicketResponse.LF, Double)
+                        TotalInput -= CType(ticketLog.TicketResponse.LF, Double)
                     End If
                 End If
             End If

@@ -20,7 +20,7 @@ Partial Public Class FrmMain
 
         Try
             Dim CheckFromPrintQueue As Boolean = False
-            Dim tis As TileItem = e.Item
+            Dim clickedTile As TileItem = e.Item
             ' Element 0 holds the label number and element 1 holds the quantity text. The reprint
             ' path reads subTitle, and the consumption loop below reads the number out of
             ' mainTitle.
@@ -33,7 +33,7 @@ Partial Public Class FrmMain
             Dim dictReturnLabels As New Dictionary(Of VelvalinLabel, VelvalinLabel)
             'Key = Holding Label, Value = actual label sent to Ticket form
             Dim dictReplaceLabels As New Dictionary(Of VelvalinLabel, VelvalinLabel)
-            Dim LFR As Integer = 0
+            Dim plyCount As Integer = 0
             For Each el In PrintQueue
                 ' The match is by reference, so only the exact object stored as the tile's Tag is
                 ' found.
@@ -41,10 +41,10 @@ Partial Public Class FrmMain
                     CheckFromPrintQueue = True 'used to avoid asking to duplicate same label
                     If Not String.IsNullOrWhiteSpace(el.Ply) Then
                         ' Ply must begin with the ply count followed by a space. For example, "3
-                        ' PLY" gives LFR = 3, and LF 120 becomes 40, so the ticket form sees LF
+                        ' PLY" gives plyCount = 3, and LF 120 becomes 40, so the ticket form sees LF
                         ' per ply.
-                        LFR = el.Ply.Substring(0, el.Ply.IndexOf(" "))
-                        el.LF = CDbl(el.LF) / LFR
+                        plyCount = el.Ply.Substring(0, el.Ply.IndexOf(" "))
+                        el.LF = CDbl(el.LF) / plyCount
                     End If
                     Using ticketForm = New FrmTicket(Me, el, False, False, False, e.Item, _isInternalTileClick)
 
@@ -200,7 +200,7 @@ Partial Public Class FrmMain
                             ' The per-ply LF is multiplied back, so the returned label carries the
                             ' full LF again.
                             If Not String.IsNullOrWhiteSpace(el.Ply) Then
-                                ticketForm.mVelvalinLabel.LF = CDbl(el.LF) * LFR
+                                ticketForm.mVelvalinLabel.LF = CDbl(el.LF) * plyCount
 
                             End If
 
@@ -216,39 +216,39 @@ Partial Public Class FrmMain
                                 TotalMaterial = 0
                             End If
 
-                            Dim UMCost As New RenleTro.Velvalin.Core.UnitMaster()
+                            Dim costSource As New RenleTro.Velvalin.Core.UnitMaster()
                             Dim TotalLegacyCost As Decimal = 0D
                             Dim CostPerUnit As Decimal = 0D
                             Dim Vendor As String = ""
                             Dim PONumber As String = ""
 
                             ' Cost is taken from the first unit master that still has unused
-                            ' material. If none has any, UMCost stays a new, empty UnitMaster.
+                            ' material. If none has any, costSource stays a new, empty UnitMaster.
                             If _unitMasters IsNot Nothing AndAlso _unitMasters.Count > 0 Then
                                 For Each um In _unitMasters
                                     If um.UnusedMaterialAmt > 0 Then
-                                        UMCost = um
+                                        costSource = um
                                         Exit For
                                     End If
                                 Next
-                                TotalLegacyCost = UMCost.TotalMaterialCost
+                                TotalLegacyCost = costSource.TotalMaterialCost
                                 ' This rounds to cents with the default banker's rounding. For
                                 ' example, 1250 / 400 = 3.125 gives 3.12.
                                 CostPerUnit = Math.Round(TotalLegacyCost / TotalMaterial, 2)
-                                Dim SelectedItemcode = UMCost.ItemCode
-                                Vendor = UMCost.Vendor
-                                PONumber = UMCost.PO_Nbr
+                                Dim SelectedItemcode = costSource.ItemCode
+                                Vendor = costSource.Vendor
+                                PONumber = costSource.PO_Nbr
                             End If
 
-                            ' UM2 is the cost record for the new label. It is kept so that, for IB
-                            ' items, its cost can be recomputed after consumption.
-                            Dim UM2 As New RenleTro.Velvalin.Core.UnitMaster(_productionRun.ProdRun, el.LabelNum, el.LabelNum, CostPerUnit, TotalLegacyCost, "", TotalMaterial, mMachineCenter.InputQuantityUnit, el.ItemCode, 0, mMachineCenter.MachineCode, Vendor, PONumber)
+                            ' labelUnitMaster is the cost record for the new label. It is kept so
+                            ' that, for IB items, its cost can be recomputed after consumption.
+                            Dim labelUnitMaster As New RenleTro.Velvalin.Core.UnitMaster(_productionRun.ProdRun, el.LabelNum, el.LabelNum, CostPerUnit, TotalLegacyCost, "", TotalMaterial, mMachineCenter.InputQuantityUnit, el.ItemCode, 0, mMachineCenter.MachineCode, Vendor, PONumber)
 
                             Dim res As CoreResponse
 
                             ' A failed insert stops the click before the ticket log and the print,
                             ' although el.LabelNum has already been assigned.
-                            If _coreClient.UnitMaster_Insert(UM2, res) Then
+                            If _coreClient.UnitMaster_Insert(labelUnitMaster, res) Then
                                 If Not res.IsError Then
 
                                 End If
@@ -264,10 +264,10 @@ Partial Public Class FrmMain
                             ' covers the remainder is linked too. For example, 900 with units of
                             ' 500, 300 and 400 links all three: 900 becomes 400, then 100, then
                             ' the loop stops.
-                            Dim tempLabelNum As Integer = ExtractNumber(mainTitle)
-                            For Each Fg In _unitMasters
-                                If Fg.UnusedMaterialAmt > 0 Then
-                                    Dim uMaster As New RenleTro.Velvalin.Core.UnitMaster(_productionRun.ProdRun, Fg.InboundUnit, el.LabelNum, Nothing, Nothing, "", Nothing, mMachineCenter.InputQuantityUnit, "", Nothing, mMachineCenter.MachineCode, "", "")
+                            Dim remainingAmt As Integer = ExtractNumber(mainTitle)
+                            For Each inboundUm In _unitMasters
+                                If inboundUm.UnusedMaterialAmt > 0 Then
+                                    Dim uMaster As New RenleTro.Velvalin.Core.UnitMaster(_productionRun.ProdRun, inboundUm.InboundUnit, el.LabelNum, Nothing, Nothing, "", Nothing, mMachineCenter.InputQuantityUnit, "", Nothing, mMachineCenter.MachineCode, "", "")
                                     If _coreClient.UnitMaster_Insert(uMaster, res) Then
                                         If Not res.IsError Then
 
@@ -279,10 +279,10 @@ Partial Public Class FrmMain
                                     End If
                                 End If
 
-                                If Fg.UnusedMaterialAmt >= tempLabelNum Then
+                                If inboundUm.UnusedMaterialAmt >= remainingAmt Then
                                     Exit For
                                 End If
-                                tempLabelNum -= Fg.UnusedMaterialAmt
+                                remainingAmt -= inboundUm.UnusedMaterialAmt
                             Next
 
                             ' The detail lines carry the same label number as the ticket they
@@ -297,14 +297,14 @@ Partial Public Class FrmMain
                             ' The ticket log stores LF per ply, and the label in memory keeps the
                             ' full LF. The divide, insert and multiply must stay in this order.
                             If Not String.IsNullOrWhiteSpace(ticketForm.mVelvalinLabel.Ply) Then
-                                LFR = ticketForm.mVelvalinLabel.Ply.Substring(0, ticketForm.mVelvalinLabel.Ply.IndexOf(" "))
-                                ticketForm.mVelvalinLabel.LF = CDbl(ticketForm.mVelvalinLabel.LF) / LFR
+                                plyCount = ticketForm.mVelvalinLabel.Ply.Substring(0, ticketForm.mVelvalinLabel.Ply.IndexOf(" "))
+                                ticketForm.mVelvalinLabel.LF = CDbl(ticketForm.mVelvalinLabel.LF) / plyCount
                             End If
 
-                            Dim tlRespone As CoreResponse
-                            _coreClient.TicketLog_Insert(ticketForm.mVelvalinLabel, tlRespone)
+                            Dim ticketLogResponse As CoreResponse
+                            _coreClient.TicketLog_Insert(ticketForm.mVelvalinLabel, ticketLogResponse)
                             If Not String.IsNullOrWhiteSpace(ticketForm.mVelvalinLabel.Ply) Then
-                                ticketForm.mVelvalinLabel.LF = CDbl(ticketForm.mVelvalinLabel.LF) * LFR
+                                ticketForm.mVelvalinLabel.LF = CDbl(ticketForm.mVelvalinLabel.LF) * plyCount
 
                             End If
 
@@ -314,19 +314,19 @@ Partial Public Class FrmMain
                                 AppLogger.LogMsg(LogLevel.Error1, LOG_MSG_DUPLICATE_LABEL_NUMBERS, ticketForm.mVelvalinLabel.LabelNum, el.LabelNum)
                             End If
                             ' If logging fails, nothing is printed and the tile stays unchanged.
-                            If Not tlRespone.IsError Then
+                            If Not ticketLogResponse.IsError Then
 
                                 ' The printed label also shows LF per ply. LF is restored right
                                 ' after the print.
                                 If Not String.IsNullOrWhiteSpace(ticketForm.mVelvalinLabel.Ply) Then
-                                    LFR = ticketForm.mVelvalinLabel.Ply.Substring(0, ticketForm.mVelvalinLabel.Ply.IndexOf(" "))
-                                    ticketForm.mVelvalinLabel.LF = CDbl(ticketForm.mVelvalinLabel.LF) / LFR
+                                    plyCount = ticketForm.mVelvalinLabel.Ply.Substring(0, ticketForm.mVelvalinLabel.Ply.IndexOf(" "))
+                                    ticketForm.mVelvalinLabel.LF = CDbl(ticketForm.mVelvalinLabel.LF) / plyCount
                                 End If
                                 Dim labeldata As String = BuildVelvalinLabel(ticketForm.mVelvalinLabel)
                                 _printerControl.SendLabelFormat(labeldata)
 
                                 If Not String.IsNullOrWhiteSpace(ticketForm.mVelvalinLabel.Ply) Then
-                                    ticketForm.mVelvalinLabel.LF = CDbl(ticketForm.mVelvalinLabel.LF) * LFR
+                                    ticketForm.mVelvalinLabel.LF = CDbl(ticketForm.mVelvalinLabel.LF) * plyCount
 
                                 End If
 
@@ -399,10 +399,10 @@ Partial Public Class FrmMain
 
                                         End If
                                     End If
-                                    UM2.UMCost = totaloutboundCost
-                                    UM2.TotalMaterialCost = UM2.UMCost * UM2.UnusedMaterialAmt
+                                    labelUnitMaster.UMCost = totaloutboundCost
+                                    labelUnitMaster.TotalMaterialCost = labelUnitMaster.UMCost * labelUnitMaster.UnusedMaterialAmt
                                     Dim res2 As CoreResponse
-                                    If Not _coreClient.UnitMaster_Update(UM2, res2) Then
+                                    If Not _coreClient.UnitMaster_Update(labelUnitMaster, res2) Then
                                         BigMessageBox.Show("Failure in Update New UnitMaster. Updating Old Record", 0, MsgBoxStyle.Exclamation, MessageBoxIcon.None, MessageBoxDefaultButton.Button1, 0)
                                         AppLogger.LogMsg(LogLevel.Error2, LOG_MSG_UPDATE_UNITMASTER_ERROR, res2?.ErrMsg)
                                     End If
@@ -410,11 +410,11 @@ Partial Public Class FrmMain
                                 End If
 
                                 'auto update old label
-                                If tis.Elements.Count > 0 Then
+                                If clickedTile.Elements.Count > 0 Then
                                     ' After this, the tile shows the new label number. A later
                                     ' click on this tile finds no queue match and reprints by this
                                     ' number.
-                                    tis.Elements(0).Text = el.LabelNum
+                                    clickedTile.Elements(0).Text = el.LabelNum
 
                                 End If
 
@@ -455,15 +455,15 @@ Partial Public Class FrmMain
                                 PrintQueue.Remove(el)
 
                             Else
-                                AppLogger.LogMsg(LogLevel.Error1, LOG_MSG_INSERT_TICKET_LOG_ERROR, tlRespone.ErrMsg)
-                                BigMessageBox.Show(RESOURCE_LOG_ERROR + tlRespone.ErrMsg, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, 0)
+                                AppLogger.LogMsg(LogLevel.Error1, LOG_MSG_INSERT_TICKET_LOG_ERROR, ticketLogResponse.ErrMsg)
+                                BigMessageBox.Show(RESOURCE_LOG_ERROR + ticketLogResponse.ErrMsg, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, 0)
                             End If
 
                         Else
                             ' When the form is cancelled, no number, cost, log or print is made.
                             ' The per-ply LF is multiplied back, then the queue swap and the title
                             ' refresh run.
-                            If Not String.IsNullOrWhiteSpace(el.Ply) Then el.LF = CDbl(el.LF) * LFR
+                            If Not String.IsNullOrWhiteSpace(el.Ply) Then el.LF = CDbl(el.LF) * plyCount
                             For Each rl In dictReturnLabels
                                 PrintQueue.Remove(rl.Key)
                                 PrintQueue.Add(rl.Value)

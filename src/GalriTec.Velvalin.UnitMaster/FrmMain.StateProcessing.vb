@@ -102,8 +102,8 @@ Partial Public Class FrmMain
                 ' When no machine center is configured, one is picked from the list and written
                 ' back to the configuration, so later starts reuse that choice.
                 If App.Configuration.MachineCenter = "" Then
-                    Dim xyz As New Random
-                    Dim choice As Integer = xyz.Next(0, _machineCenters.Count)
+                    Dim random As New Random
+                    Dim choice As Integer = random.Next(0, _machineCenters.Count)
                     App.Configuration.MachineCenter = _machineCenters(choice).MachineCode
                     App.Configuration.Write()
                 End If

@@ -82,15 +82,15 @@ Partial Public Class FrmMain
                         If inresp.UnitMasterList IsNot Nothing Then
                             If inresp.UnitMasterList.Count > 0 Then
 
-                                Dim setOfStrings As New List(Of String)
+                                Dim seenInboundUnits As New List(Of String)
 
                                 Dim uniqueMasterList As New List(Of RenleTro.Velvalin.Core.UnitMaster)
 
 
                                 For Each master As RenleTro.Velvalin.Core.UnitMaster In inresp.UnitMasterList
                                     'Only add the relationship once if an item is unassigned or we havent used it before
-                                    If master.InboundUnit <> master.OutboundUnit OrElse Not setOfStrings.Contains(master.InboundUnit) Then
-                                        setOfStrings.Add(master.InboundUnit)
+                                    If master.InboundUnit <> master.OutboundUnit OrElse Not seenInboundUnits.Contains(master.InboundUnit) Then
+                                        seenInboundUnits.Add(master.InboundUnit)
                                         uniqueMasterList.Add(master)
                                     End If
                                 Next
@@ -121,15 +121,15 @@ Partial Public Class FrmMain
                 If outresp.IsError = False AndAlso outresp.UnitMasterList IsNot Nothing Then
                     If outresp.UnitMasterList.Count > 0 Then
 
-                        Dim setOfStrings As New List(Of String)
+                        Dim seenInboundUnits As New List(Of String)
 
                         Dim uniqueMasterList As New List(Of RenleTro.Velvalin.Core.UnitMaster)
 
 
                         For Each master As RenleTro.Velvalin.Core.UnitMaster In outresp.UnitMasterList
                             'Only add the relationship once if an item is unassigned or we havent used it before
-                            If master.InboundUnit <> master.OutboundUnit OrElse Not setOfStrings.Contains(master.InboundUnit) Then
-                                setOfStrings.Add(master.InboundUnit)
+                            If master.InboundUnit <> master.OutboundUnit OrElse Not seenInboundUnits.Contains(master.InboundUnit) Then
+                                seenInboundUnits.Add(master.InboundUnit)
                                 uniqueMasterList.Add(master)
                             End If
                         Next
@@ -161,7 +161,7 @@ Partial Public Class FrmMain
     End Sub
 
 
-    Private Sub OnTicketNodeSelectedDouble(sender As Object, e As TreeNodeMouseClickEventArgs) Handles treeUnitRelationships.NodeMouseClick
+    Private Sub OnTicketNodeClick(sender As Object, e As TreeNodeMouseClickEventArgs) Handles treeUnitRelationships.NodeMouseClick
         Dim tckresp As CoreTicketLogResponse
         Try
 
@@ -196,8 +196,8 @@ Partial Public Class FrmMain
                             ' A label is printed only when the ticket dialog returns OK;
                             ' cancelling prints nothing.
                             If ticketForm.ShowDialog = DialogResult.OK Then
-                                Dim EvelvalinLabel As String = BuildVelvalinLabel(tckresp.TicketResponse)
-                                _printerControl.SendLabelFormat(EvelvalinLabel)
+                                Dim labelFormat As String = BuildVelvalinLabel(tckresp.TicketResponse)
+                                _printerControl.SendLabelFormat(labelFormat)
                             End If
 
                             Exit Sub
@@ -213,8 +213,8 @@ Partial Public Class FrmMain
                         'Open Windows subfunctions
                         Using ticketForm As New FrmTicket(Me, tckresp.TicketResponse, True, True, True, Nothing, False)
                             If ticketForm.ShowDialog = DialogResult.OK Then
-                                Dim EvelvalinLabel As String = BuildVelvalinLabel(tckresp.TicketResponse)
-                                _printerControl.SendLabelFormat(EvelvalinLabel)
+                                Dim labelFormat As String = BuildVelvalinLabel(tckresp.TicketResponse)
+                                _printerControl.SendLabelFormat(labelFormat)
                             End If
 
                             Exit Sub
@@ -234,9 +234,9 @@ Partial Public Class FrmMain
 
                         If sageresp.SageUnitMasterList IsNot Nothing AndAlso sageresp.SageUnitMasterList.Count > 0 Then
 
-                            Dim FromSageTicket As SageUnitMaster = sageresp.SageUnitMasterList(0)
+                            Dim sageUnit As SageUnitMaster = sageresp.SageUnitMasterList(0)
 
-                            Using frmNewInput As New FrmInput(nodeText, FromSageTicket, True, True)
+                            Using frmNewInput As New FrmInput(nodeText, sageUnit, True, True)
 
                                 frmNewInput.ShowDialog()
                                 Exit Sub
@@ -253,9 +253,9 @@ Partial Public Class FrmMain
 
                         If sageresp.SageUnitMasterList IsNot Nothing AndAlso sageresp.SageUnitMasterList.Count > 0 Then
 
-                            Dim FromSageTicket As SageUnitMaster = sageresp.SageUnitMasterList(0)
+                            Dim sageUnit As SageUnitMaster = sageresp.SageUnitMasterList(0)
 
-                            Using frmNewInput As New FrmInput(nodeText, FromSageTicket, True, True)
+                            Using frmNewInput As New FrmInput(nodeText, sageUnit, True, True)
 
                                 frmNewInput.ShowDialog()
                                 Exit Sub
@@ -356,7 +356,7 @@ Partial Public Class FrmMain
         End Try
     End Sub
 
-    Private Sub OnBarcodeChanged(sender As Object, e As EventArgs) Handles btnBarcode.Click
+    Private Sub OnScanButtonClick(sender As Object, e As EventArgs) Handles btnBarcode.Click
         ProcessScannedUnit(teBarcode.Text)
     End Sub
 

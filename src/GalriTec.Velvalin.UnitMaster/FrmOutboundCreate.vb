@@ -242,38 +242,38 @@ Public Class FrmOutboundCreate
             ' Calculate LF & BF
             Dim LF As Double
             Dim BF As Double
-            Dim intThickness As Double
-            Dim intPieces As Double
-            Dim intAvgLength As Double
-            Dim intWidth As Double
+            Dim dblThickness As Double
+            Dim dblPieces As Double
+            Dim dblAvgLength As Double
+            Dim dblWidth As Double
             Try
                 ' Fractions from the drop-down map to decimals ("1 3/4" is 1.75). Other text is
                 ' parsed as a number, and anything unparseable, including "--" or blank, counts as
                 ' 1.
                 If mFrmMain.mThickness = "1" Then ' If Thickness if 1
-                    intThickness = 1
+                    dblThickness = 1
                 ElseIf mFrmMain.mThickness = "1 1/4" Then
-                    intThickness = 1.25
+                    dblThickness = 1.25
                 ElseIf mFrmMain.mThickness = "1 1/2" Then
-                    intThickness = 1.5
+                    dblThickness = 1.5
                 ElseIf mFrmMain.mThickness = "1 3/4" Then
-                    intThickness = 1.75
+                    dblThickness = 1.75
                 ElseIf mFrmMain.mThickness = "2" Then
-                    intThickness = 2
+                    dblThickness = 2
                 Else
-                    intThickness = Double.Parse(mFrmMain.mThickness)
+                    dblThickness = Double.Parse(mFrmMain.mThickness)
                 End If
             Catch ex As Exception
-                intThickness = 1
+                dblThickness = 1
             End Try
             ' A width that does not parse stays 0, which makes BF 0 and the RSA B division
             ' infinite.
-            Double.TryParse(mFrmMain.mWidth, intWidth)
+            Double.TryParse(mFrmMain.mWidth, dblWidth)
             If MachineCenterInfo.MachineCode = "RSA B" Then
                 ' Output entered as BF is turned back into LF as floor(BF / width / thickness *
                 ' 12). For example, 100 BF at 4 wide and 1 1/2 thick gives 200 LF. A non-numeric
                 ' BF makes CDbl throw into the outer Catch.
-                LF = Math.Floor(CDbl(mFrmMain.mBF) / intWidth / intThickness * 12)
+                LF = Math.Floor(CDbl(mFrmMain.mBF) / dblWidth / dblThickness * 12)
                 BF = CDbl(mFrmMain.mBF)
             ElseIf MachineCenterInfo.MachineCode = "RSA A" Or
                MachineCenterInfo.MachineCode = "EJ Band Resaw" Or
@@ -288,41 +288,41 @@ Public Class FrmOutboundCreate
                MachineCenterInfo.MachineCode = "EJ Table Saw" And mFrmMain.mAvgLength <> "" Or
                MachineCenterInfo.MachineCode = "EJ Table Saw B" And mFrmMain.mAvgLength <> "" Then
 
-                Double.TryParse(mFrmMain.mPieces, intPieces)
-                Double.TryParse(mFrmMain.mAvgLength, intAvgLength)
+                Double.TryParse(mFrmMain.mPieces, dblPieces)
+                Double.TryParse(mFrmMain.mAvgLength, dblAvgLength)
                 ' Both results round up. 30 pieces at 8.5 give 255 LF; at 4 wide and 1 1/4 thick,
                 ' BF = ceil(255 * 4 * 1.25 / 12) = ceil(106.25) = 107. Pieces, length or width
                 ' that did not parse count as 0.
-                LF = Math.Ceiling(intPieces * intAvgLength)
-                BF = Math.Ceiling((LF * intWidth * intThickness) / 12)
+                LF = Math.Ceiling(dblPieces * dblAvgLength)
+                BF = Math.Ceiling((LF * dblWidth * dblThickness) / 12)
             Else
-                Double.TryParse(mFrmMain.mAvgLength, intAvgLength)
+                Double.TryParse(mFrmMain.mAvgLength, dblAvgLength)
                 ' Partial Special Case LF
                 If (chkPartial.Checked AndAlso mFrmMain.mLF = "--" AndAlso mLabel.LF IsNot Nothing AndAlso mLabel.LF <> "--") Then
-                    Double.TryParse(mFrmMain.mPieces, intPieces)
-                    LF = Math.Ceiling(intPieces * intAvgLength)
-                    BF = Math.Ceiling((LF * intWidth * intThickness) / 12)
+                    Double.TryParse(mFrmMain.mPieces, dblPieces)
+                    LF = Math.Ceiling(dblPieces * dblAvgLength)
+                    BF = Math.Ceiling((LF * dblWidth * dblThickness) / 12)
                 Else
                     ' LF stays 0 on this path and the label LF comes from mLF below. The entered
                     ' LF text is converted for the multiplication, and a non-numeric value throws
                     ' into the outer Catch.
-                    BF = Math.Ceiling(mFrmMain.mLF * intWidth * intThickness / 12)
+                    BF = Math.Ceiling(mFrmMain.mLF * dblWidth * dblThickness / 12)
                 End If
             End If
 
-            Dim intNumOfFill As Integer
+            Dim intInput As Integer
             ' A non-numeric mInput leaves 0, which is stored as both UMCost and Lengths.
-            Integer.TryParse(mFrmMain.mInput, intNumOfFill)
+            Integer.TryParse(mFrmMain.mInput, intInput)
             Dim OutboundRow As New RenleTro.Velvalin.Core.UnitMaster
             OutboundRow.ProdRun = mProdRun.ProdRun
             OutboundRow.InboundUnit = 0
             OutboundRow.OutboundUnit = 0
-            OutboundRow.UMCost = intNumOfFill
+            OutboundRow.UMCost = intInput
             OutboundRow.CountedBy = mFrmMain.mCountedBy
             OutboundRow.UnusedMaterialAmt = 0
             OutboundRow.MaterialUM = MachineCenterInfo.OutputQuantityUnit
             OutboundRow.ItemCode = ""
-            OutboundRow.Lengths = intNumOfFill
+            OutboundRow.Lengths = intInput
             OutboundRow.OutputProcess = MachineCenterInfo.MachineCode
             OutboundRow.Vendor = ""
             OutboundRow.PO_Nbr = ""
@@ -373,10 +373,10 @@ Public Class FrmOutboundCreate
             CurrentLabel.Fill = mFrmMain.mFill
             CurrentLabel.NumOfFill = mFrmMain.mNumOfFill
             CurrentLabel.BF = BF.ToString
-            ' intPieces is only filled on the paths that compute LF from pieces. Elsewhere it is 0
+            ' dblPieces is only filled on the paths that compute LF from pieces. Elsewhere it is 0
             ' and Ripsaw centers fall back to the entered text.
-            If (intPieces > 0) Then
-                CurrentLabel.PC = intPieces.ToString
+            If (dblPieces > 0) Then
+                CurrentLabel.PC = dblPieces.ToString
             ElseIf CurrentLabel.MachineCenter.Contains("Ripsaw") Or CurrentLabel.MachineCenter = "EJ Ripsaw" Or MachineCenterInfo.MachineCode = "EJ Ripsaw B" Or MachineCenterInfo.MachineCode = "EJ Ripsaw C" Then
                 CurrentLabel.PC = mFrmMain.mPieces
             Else
@@ -650,11 +650,11 @@ Public Class FrmOutboundCreate
                     Next
 
                     row.Cells(1) = DataCell
-                    Dim comboxbox As DataGridViewComboBoxCell = row.Cells(1)
-                    If comboxbox.Value IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(comboxbox.Value.ToString()) Then
+                    Dim comboBox As DataGridViewComboBoxCell = row.Cells(1)
+                    If comboBox.Value IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(comboBox.Value.ToString()) Then
                         Exit For ' Already has a value, no need to set default
                     End If
-                    comboxbox.Value = comboxbox.Items(0) ' Default to 1st item in Dropdown
+                    comboBox.Value = comboBox.Items(0) ' Default to 1st item in Dropdown
                     Exit For
                 End If
             Next
@@ -671,11 +671,11 @@ Public Class FrmOutboundCreate
                     DataCell.Items.AddRange(strItems)
 
                     row.Cells(1) = DataCell
-                    Dim comboxbox As DataGridViewComboBoxCell = row.Cells(1)
-                    If comboxbox.Value IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(comboxbox.Value.ToString()) Then
+                    Dim comboBox As DataGridViewComboBoxCell = row.Cells(1)
+                    If comboBox.Value IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(comboBox.Value.ToString()) Then
                         Exit For ' Already has a value, no need to set default
                     End If
-                    comboxbox.Value = comboxbox.Items(0) ' Default to 1st item in Dropdown
+                    comboBox.Value = comboBox.Items(0) ' Default to 1st item in Dropdown
                     Exit For
                 End If
             Next
