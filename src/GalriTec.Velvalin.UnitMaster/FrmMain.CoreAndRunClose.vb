@@ -21,7 +21,6 @@ Partial Public Class FrmMain
             Dim TotalUnUsedMaterial As Integer = 0
             Dim tempOutboundUM As RenleTro.Velvalin.Core.UnitMaster
             Dim openOutboundUnitMasters As New List(Of RenleTro.Velvalin.Core.UnitMaster)
-            Dim tempInboundDict As New Dictionary(Of String, Decimal)
             MultipleInboundMatPull = New Dictionary(Of String, String)
 
             For Each inboundUM As RenleTro.Velvalin.Core.UnitMaster In _unitMasters
@@ -45,7 +44,7 @@ Partial Public Class FrmMain
 
                     ' An all-zero code becomes an empty string here, CLng then throws, and the
                     ' whole cost update stops.
-                    unitCode = unitCode.ToString.TrimStart("0")
+                    unitCode = unitCode.TrimStart("0")
 
                     AppLogger.LogMsg(LogLevel.Informational, $"Fetching Outbound UnitMaster {unitCode}")
                     Dim coreResponse As CoreUnitMasterResponse = Nothing
@@ -152,7 +151,7 @@ Partial Public Class FrmMain
                         Dim SourceUnits As String = ""
 
                         For Each sourceUm As RenleTro.Velvalin.Core.UnitMaster In _unitMasters
-                            SourceUnits &= $"/{sourceUm.InboundUnit.ToString.TrimStart("0")}"
+                            SourceUnits &= $"/{sourceUm.InboundUnit.TrimStart("0")}"
                         Next
                         ' Example: inbound units "0012" and "345" give "/12/345/". If _unitMasters
                         ' is Nothing, TempInboundUnits stays Nothing.
@@ -168,7 +167,7 @@ Partial Public Class FrmMain
                         Dim SourceUnits As String = ""
 
                         For Each sourceUm In OutboundUnitCodes
-                            SourceUnits &= $"/{sourceUm.ToString.TrimStart("0")}"
+                            SourceUnits &= $"/{sourceUm.TrimStart("0")}"
                         Next
 
                         TempOutboundUnits = $"{SourceUnits}/"
@@ -379,8 +378,6 @@ Partial Public Class FrmMain
                     lblCoreStatus.BackColor = Color.Red
                     lblCoreStatus.ForeColor = Color.White
                     ActivityLogger.Log("Not connected to CoreService")
-
-                    Dim msg As String = "Connection to CoreService(velvalin) from " & App.Configuration.StationName & " is down or unavailable"
                 End If
             End If
         Catch ex As Exception

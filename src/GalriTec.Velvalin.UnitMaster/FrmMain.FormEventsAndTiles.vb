@@ -83,7 +83,7 @@ Partial Public Class FrmMain
                     ' Leading zeros are stripped and every code is preceded by a comma. Units
                     ' "00123" and "45" end up as ",123,45," once the trailing comma below is
                     ' added.
-                    strInbound &= "," & Um.InboundUnit.ToString.TrimStart("0")
+                    strInbound &= "," & Um.InboundUnit.TrimStart("0")
                 Next
 
 
@@ -101,7 +101,7 @@ Partial Public Class FrmMain
                 Dim strOutbound As String
 
                 For Each str As String In OutboundUnitCodes
-                    strOutbound &= "," & str.ToString.TrimStart("0")
+                    strOutbound &= "," & str.TrimStart("0")
                 Next
 
                 OutboundUnits = strOutbound & ","

@@ -31,8 +31,6 @@ Partial Public Class FrmMain
             ' Key is the queued label and Value is the label returned by the ticket form. It is
             ' filled only when the form returns OK.
             Dim dictReturnLabels As New Dictionary(Of VelvalinLabel, VelvalinLabel)
-            'Key = Holding Label, Value = actual label sent to Ticket form
-            Dim dictReplaceLabels As New Dictionary(Of VelvalinLabel, VelvalinLabel)
             Dim plyCount As Integer = 0
             For Each el In PrintQueue
                 ' The match is by reference, so only the exact object stored as the tile's Tag is
@@ -235,7 +233,6 @@ Partial Public Class FrmMain
                                 ' This rounds to cents with the default banker's rounding. For
                                 ' example, 1250 / 400 = 3.125 gives 3.12.
                                 CostPerUnit = Math.Round(TotalLegacyCost / TotalMaterial, 2)
-                                Dim SelectedItemcode = costSource.ItemCode
                                 Vendor = costSource.Vendor
                                 PONumber = costSource.PO_Nbr
                             End If
@@ -506,7 +503,7 @@ Partial Public Class FrmMain
                 Dim ticketlogResponse As CoreTicketLogResponse
                 ' The number is tried padded to six digits first and then to five, so "42" looks
                 ' up "000042" and then "00042".
-                _coreClient.TicketLog_GetByLabelNum(tempLabelNum.ToString.PadLeft(6, "0"), ticketlogResponse)
+                _coreClient.TicketLog_GetByLabelNum(tempLabelNum.PadLeft(6, "0"), ticketlogResponse)
                 If Not ticketlogResponse.IsError AndAlso ticketlogResponse.TicketResponse IsNot Nothing Then
                     Using ticketForm As New FrmTicket(Me, ticketlogResponse.TicketResponse, True, False, False, e.Item, False)
                         If ticketForm.ShowDialog = DialogResult.OK Then
@@ -518,7 +515,7 @@ Partial Public Class FrmMain
 
                     Return
                 End If
-                _coreClient.TicketLog_GetByLabelNum(tempLabelNum.ToString.PadLeft(5, "0"), ticketlogResponse)
+                _coreClient.TicketLog_GetByLabelNum(tempLabelNum.PadLeft(5, "0"), ticketlogResponse)
                 If Not ticketlogResponse.IsError AndAlso ticketlogResponse.TicketResponse IsNot Nothing Then
                     Using ticketForm As New FrmTicket(Me, ticketlogResponse.TicketResponse, True, False, False, e.Item, False)
                         If ticketForm.ShowDialog = DialogResult.OK Then
@@ -531,7 +528,7 @@ Partial Public Class FrmMain
                     Return
                 End If
 
-                BigMessageBox.Show("No Ticket found with label number " + tempLabelNum.ToString + vbCrLf + ticketlogResponse.ErrMsg, "Error", MessageBoxButtons.OK, MessageBoxIcon.None, MessageBoxDefaultButton.Button1, 0)
+                BigMessageBox.Show("No Ticket found with label number " + tempLabelNum + vbCrLf + ticketlogResponse.ErrMsg, "Error", MessageBoxButtons.OK, MessageBoxIcon.None, MessageBoxDefaultButton.Button1, 0)
             End If
 
         Catch ex As Exception

@@ -34,8 +34,7 @@ Partial Public Class FrmMain
             Else
                 If Not lblBarcodeStatus.Text = "Scanner Disconnected" Then ActivityLogger.Log("F7QiQEcfwW")
             End If
-            Dim statusText As String = String.Format("Scanner {0}", If(connected, "Connected", "Disconnected"))
-            lblBarcodeStatus.Text = statusText
+            lblBarcodeStatus.Text = String.Format("Scanner {0}", If(connected, "Connected", "Disconnected"))
             lblBarcodeStatus.ForeColor = If(connected, Color.Black, Color.White)
             lblBarcodeStatus.BackColor = If(connected, Color.LimeGreen, Color.Red)
         Catch ex As Exception
@@ -241,7 +240,6 @@ Partial Public Class FrmMain
         Try
             Dim item As TileItem = e.Item ' get selected Inbound tile
             Dim ticketId As String = item.Elements(0).Text ' TicketID from clicked tile
-            Dim tileText As String = item.Elements(1).Text
 
             Dim ticketResponse As CoreTicketLogResponse = Nothing
             _coreClient.TicketLog_GetByLabelNum(ticketId, ticketResponse)

@@ -20,8 +20,7 @@ Partial Public Class FrmMain
 
             'Get number from Unit Master Description (i.e. "1 - 20200916.1")
 
-            Dim clickedTileElement = clickedTile.Elements(1)
-            Dim inboundTileAmt As Integer = ExtractNumber(clickedTileElement.Text)
+            Dim inboundTileAmt As Integer = ExtractNumber(clickedTile.Elements(1).Text)
             ' Passing False only lowers MaterialAmtLeft; the unit master itself is not saved back
             ' to Core.
             ConsumeInboundMaterial(False, inboundTileAmt, clickedTile)
@@ -262,10 +261,8 @@ Partial Public Class FrmMain
 
     Public Sub RemoveOutboundTile(ByVal title As String, ByVal clickedTile As TileItem)
         Try
-            Dim ItemLabelElement As TileItemElement = clickedTile.Elements(0)
-            Dim ItemElement = clickedTile.Elements(1)
-            Dim removedLabelStr = CType(ItemLabelElement.Text, String)
-            Dim outboundTileAmt As Integer = ExtractNumber(CType(ItemElement.Text, String))
+            Dim removedLabelStr = clickedTile.Elements(0).Text
+            Dim outboundTileAmt As Integer = ExtractNumber(clickedTile.Elements(1).Text)
 
             ' An empty label marks an unprinted tile, whose amount never reached the totals.
             If removedLabelStr <> "" Then

@@ -177,9 +177,7 @@ Partial Public Class FrmMain
 
                 If numberMatch.Success Then
                     ' Convert the numeric part to an integer to remove leading zeros
-                    Dim numericString As String = Integer.Parse(numberMatch.Value).ToString()
-
-                    nodeText = numericString
+                    nodeText = Integer.Parse(numberMatch.Value).ToString()
 
                     ' Pad to 5
                     nodeText = nodeText.PadLeft(5, "0")
@@ -221,8 +219,7 @@ Partial Public Class FrmMain
                         End Using
                     End If
                     ' Rebuilds the bare number because nodeText now holds the 6-digit form.
-                    numericString = Integer.Parse(numberMatch.Value).ToString()
-                    nodeText = numericString
+                    nodeText = Integer.Parse(numberMatch.Value).ToString()
 
                     ' Pad to 5
                     nodeText = nodeText.PadLeft(5, "0")
@@ -406,8 +403,7 @@ Partial Public Class FrmMain
                             Using pcsForm As New FrmEnterPcs()
                                 If pcsForm.ShowDialog() = DialogResult.OK Then
 
-                                    Dim numPCs As Integer = 0
-                                    numPCs = pcsForm.UserInput
+                                    Dim numPCs As Integer = pcsForm.UserInput
                                     ' PC is set before the check, but the ticket is abandoned when
                                     ' the check fails.
                                     VelvalinTicket.PC = numPCs.ToString()

@@ -21,9 +21,7 @@ Partial Public Class FrmMain
                 ActivityLogger.Log("Checking printer status - Disconnected")
             End If
 
-            Dim statusText As String = $"Printer: {If(connected, "Online", "Offline")}"
-
-            lblPrinterStatus.Text = statusText
+            lblPrinterStatus.Text = $"Printer: {If(connected, "Online", "Offline")}"
 
             ' Online shows black on green and offline shows white on red.
             lblPrinterStatus.ForeColor = If(connected, Color.Black, Color.White)

@@ -392,7 +392,7 @@ Public Class FrmOutboundCreate
             CurrentLabel.WorkCenter = mFrmMain.mWorkCenter.Replace("--", "")
             CurrentLabel.CountedBy = mFrmMain.mCountedBy.Replace("--", "")
             CurrentLabel.DateField = DateTime.Now.ToString("MM/dd/yyyy")
-            CurrentLabel.ProductSize = mFrmMain.mThickness.Replace("--", "") & "x" & mFrmMain.mWidth.ToString.Replace("--", "")
+            CurrentLabel.ProductSize = mFrmMain.mThickness.Replace("--", "") & "x" & mFrmMain.mWidth.Replace("--", "")
 
             CurrentLabel.FGDetails = FrmFGOutboundDetails.FGData
 
@@ -586,8 +586,7 @@ Public Class FrmOutboundCreate
             If cell.Value IsNot Nothing Then
                 ' Clears the "--" marker so the operator types into an empty cell;
                 ' OnDataGridCellEndEdit puts it back if the cell is left blank.
-                Dim strValue As String = cell.Value.ToString.Replace("--", "")
-                cell.Value = strValue
+                cell.Value = cell.Value.ToString.Replace("--", "")
             End If
         Catch ex As Exception
 
