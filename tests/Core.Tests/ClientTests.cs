@@ -22,7 +22,7 @@ namespace Core.Tests
         }
     }
 
-    /// <summary>Job 17: CoreClientControl against the Core service.</summary>
+    /// <summary>CoreClientControl against the Core service.</summary>
     public class ClientTests : IClassFixture<StandIn>
     {
         private readonly CoreClientControl _client;

@@ -9,7 +9,7 @@ using Xunit;
 
 namespace Core.Tests
 {
-    /// <summary>Job 16: the Core messages carry their data through their DataContracts as JSON.</summary>
+    /// <summary>The Core messages carry their data through their DataContracts as JSON.</summary>
     public class MessageTests
     {
         private static T FromJson<T>(string json)

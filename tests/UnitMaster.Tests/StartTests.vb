@@ -3,7 +3,7 @@ Imports System.Net
 Imports System.Net.Sockets
 Imports Newtonsoft.Json.Linq
 
-''' <summary>Jobs 1, 14 and 15: start, exit and the health refresh.</summary>
+''' <summary>Start, exit and the health refresh.</summary>
 Public Class StartTests
 
     <Fact>

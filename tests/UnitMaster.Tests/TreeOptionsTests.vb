@@ -6,7 +6,7 @@ Imports GalriTec.Velvalin.UnitMaster
 Imports Newtonsoft.Json.Linq
 Imports RenleTro.Velvalin.Core
 
-''' <summary>Jobs 12 and 13: the tree viewer and the options.</summary>
+''' <summary>The tree viewer and the options.</summary>
 Public Class TreeOptionsTests
 
     <Fact>

@@ -6,12 +6,12 @@ Imports Newtonsoft.Json.Linq
 Imports RenleTro.Velvalin.Core
 
 ''' <summary>
-''' Jobs 2, 3, 4, 8, 10 and 11: start a run, scan a unit, register a purchased lot, the inbound
-''' tile, end a run, switch machine center; then the rules they rest on.
+''' Start a run, scan a unit, register a purchased lot, the inbound tile, end a run, switch
+''' machine center; then the rules they rest on.
 ''' </summary>
-Public Class RunJobsTests
+Public Class ProductionRunTests
 
-#Region "Jobs"
+#Region "Operator actions"
 
     <Fact>
     Public Sub Start_production_run_opens_processing_and_restores_a_run_left_with_units()

@@ -4,8 +4,8 @@ Imports GalriTec.Velvalin.UnitMaster
 Imports Newtonsoft.Json.Linq
 Imports RenleTro.Velvalin.Core
 
-''' <summary>Jobs 5, 6, 7 and 9: create an outbound unit, print its label, reprint, use remaining.</summary>
-Public Class LabelJobsTests
+''' <summary>Create an outbound unit, print its label, reprint, use remaining.</summary>
+Public Class LabelTests
 
     <Fact>
     Public Sub CreateOutbound_refuses_a_shortage_then_queues_the_unit()
