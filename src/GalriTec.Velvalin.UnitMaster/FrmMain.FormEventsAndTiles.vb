@@ -132,14 +132,14 @@ Partial Public Class FrmMain
                     _productionRun.CloseDate = New Date(1901, 1, 1)
                 End If
 
-                Dim mCr As CoreResponse
+                Dim updateResponse As CoreResponse
 
-                _coreClient.ProductionRunMaster_Update(_productionRun, mCr)
+                _coreClient.ProductionRunMaster_Update(_productionRun, updateResponse)
 
                 ' Errors are only shown to the operator, and the linked-center work below still
                 ' runs.
-                If mCr.IsError Then
-                    BigMessageBox.Show("COAT. Error updating database record. ProdRun: " & _productionRun.ProdRun & " MachineID: " & App.Configuration.MachineID & " Err: " & mCr.ErrMsg, "Update Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, CType(0, MessageBoxOptions))
+                If updateResponse.IsError Then
+                    BigMessageBox.Show("COAT. Error updating database record. ProdRun: " & _productionRun.ProdRun & " MachineID: " & App.Configuration.MachineID & " Err: " & updateResponse.ErrMsg, "Update Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, CType(0, MessageBoxOptions))
                 End If
 
 
@@ -152,70 +152,70 @@ Partial Public Class FrmMain
                         _productionRun.MachineCenter = "+n8Kua/eBL860zPndCDovQ=="
 
 
-                        Dim mPrCR As CoreProductionRunMasterResponse
-                        mPrCR = Nothing
+                        Dim linkedRunsResponse As CoreProductionRunMasterResponse
+                        linkedRunsResponse = Nothing
                         Dim savedProdRun As String
                         ' The record itself carries the second write, so its own ProdRun is kept
                         ' here and restored once that write is done.
                         savedProdRun = _productionRun.ProdRun
 
-                        _coreClient.ProductionRunMaster_GetByMachineCenterAndMachineID("+n8Kua/eBL860zPndCDovQ==", App.Configuration.MachineID, mPrCR)
+                        _coreClient.ProductionRunMaster_GetByMachineCenterAndMachineID("+n8Kua/eBL860zPndCDovQ==", App.Configuration.MachineID, linkedRunsResponse)
 
-                        If Not mPrCR.IsError AndAlso Not mPrCR.ProductionRunList Is Nothing AndAlso mPrCR.ProductionRunList.Count > 0 Then
+                        If Not linkedRunsResponse.IsError AndAlso Not linkedRunsResponse.ProductionRunList Is Nothing AndAlso linkedRunsResponse.ProductionRunList.Count > 0 Then
                             ' A run on the linked center that is not "Closed" is reused, and only
                             ' its ProdRun number is taken. Otherwise a new run is inserted.
-                            If Not mPrCR.ProductionRunList(0).Status = "Closed" Then
-                                _productionRun.ProdRun = mPrCR.ProductionRunList(0).ProdRun
+                            If Not linkedRunsResponse.ProductionRunList(0).Status = "Closed" Then
+                                _productionRun.ProdRun = linkedRunsResponse.ProductionRunList(0).ProdRun
                             Else
 
-                                Dim mpr As New ProductionRunMaster
+                                Dim newRun As New ProductionRunMaster
 
-                                If mPrCR.ProductionRunList Is Nothing OrElse mPrCR.ProductionRunList.Count = 0 Then
-                                    mpr = New ProductionRunMaster With {.ProdRun = "UM001", .MachineID = App.Configuration.MachineID, .MachineCenter = _productionRun.MachineCenter, .StationName = "", .InboundUnits = "", .OutboundUnits = "", .OpenDate = DateTime.Now}
-                                    mpr.CloseDate = Nothing
-                                    mpr.Status = "Active"
-                                    mpr.InputMaterial = 0
-                                    mpr.OutputMaterial = 0
-                                    mpr.SavedInboundUnits = ""
-                                    mpr.SavedOutboundUnits = ""
+                                If linkedRunsResponse.ProductionRunList Is Nothing OrElse linkedRunsResponse.ProductionRunList.Count = 0 Then
+                                    newRun = New ProductionRunMaster With {.ProdRun = "UM001", .MachineID = App.Configuration.MachineID, .MachineCenter = _productionRun.MachineCenter, .StationName = "", .InboundUnits = "", .OutboundUnits = "", .OpenDate = DateTime.Now}
+                                    newRun.CloseDate = Nothing
+                                    newRun.Status = "Active"
+                                    newRun.InputMaterial = 0
+                                    newRun.OutputMaterial = 0
+                                    newRun.SavedInboundUnits = ""
+                                    newRun.SavedOutboundUnits = ""
 
-                                    mpr.MaterialUM = mMachineCenter.InputQuantityUnit
-                                    mpr.ProductSize = ""
+                                    newRun.MaterialUM = mMachineCenter.InputQuantityUnit
+                                    newRun.ProductSize = ""
 
-                                    mpr.TimeStamp = DateTime.Now
+                                    newRun.TimeStamp = DateTime.Now
                                 Else
-                                    Dim prInt As Integer
+                                    Dim nextRunNumber As Integer
                                     ' The next number comes from the digits of the first listed
                                     ' run, with no zero padding. "UM041" gives 41 + 1 = 42 and the
                                     ' new run "UM42"; "UM001" gives "UM2".
-                                    prInt = Convert.ToInt32(Regex.Replace(mPrCR.ProductionRunList(0).ProdRun, "[^0-9]", "")) + 1
-                                    mpr = New ProductionRunMaster With {.ProdRun = "UM" & prInt.ToString, .MachineID = App.Configuration.MachineID, .MachineCenter = _productionRun.MachineCenter, .StationName = "", .InboundUnits = "", .OutboundUnits = "", .OpenDate = DateTime.Now}
-                                    mpr.CloseDate = Nothing
-                                    mpr.Status = "Active"
-                                    mpr.InputMaterial = 0
-                                    mpr.OutputMaterial = 0
-                                    mpr.SavedInboundUnits = ""
-                                    mpr.SavedOutboundUnits = ""
+                                    nextRunNumber = Convert.ToInt32(Regex.Replace(linkedRunsResponse.ProductionRunList(0).ProdRun, "[^0-9]", "")) + 1
+                                    newRun = New ProductionRunMaster With {.ProdRun = "UM" & nextRunNumber.ToString, .MachineID = App.Configuration.MachineID, .MachineCenter = _productionRun.MachineCenter, .StationName = "", .InboundUnits = "", .OutboundUnits = "", .OpenDate = DateTime.Now}
+                                    newRun.CloseDate = Nothing
+                                    newRun.Status = "Active"
+                                    newRun.InputMaterial = 0
+                                    newRun.OutputMaterial = 0
+                                    newRun.SavedInboundUnits = ""
+                                    newRun.SavedOutboundUnits = ""
 
-                                    mpr.MaterialUM = mMachineCenter.InputQuantityUnit
-                                    mpr.ProductSize = ""
+                                    newRun.MaterialUM = mMachineCenter.InputQuantityUnit
+                                    newRun.ProductSize = ""
 
-                                    mpr.TimeStamp = DateTime.Now
+                                    newRun.TimeStamp = DateTime.Now
                                 End If
 
-                                Dim mCR0 As CoreResponse
+                                Dim insertResponse As CoreResponse
 
-                                _coreClient.ProductionRunMaster_Insert(mpr, mCR0)
+                                _coreClient.ProductionRunMaster_Insert(newRun, insertResponse)
 
-                                If mCR0.IsError Then
-                                    BigMessageBox.Show("COAT. Error inserting database record. ProdRun: " & mpr.ProdRun & " MachineID: " & App.Configuration.MachineID & " Err: " & mCR0.ErrMsg, "Insert Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, CType(0, MessageBoxOptions))
+                                If insertResponse.IsError Then
+                                    BigMessageBox.Show("COAT. Error inserting database record. ProdRun: " & newRun.ProdRun & " MachineID: " & App.Configuration.MachineID & " Err: " & insertResponse.ErrMsg, "Insert Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, CType(0, MessageBoxOptions))
                                 Else
-                                    lblProductionRun.Text = "Production Run: " & mpr.ProdRun
+                                    lblProductionRun.Text = "Production Run: " & newRun.ProdRun
                                 End If
 
                                 ' The insert result is not checked here, so the update below
                                 ' targets the new run number even if the insert reported an error.
-                                _productionRun.ProdRun = mpr.ProdRun
+                                _productionRun.ProdRun = newRun.ProdRun
 
                             End If
 
@@ -226,10 +226,10 @@ Partial Public Class FrmMain
                         ' center's run. If the lookup failed or returned no runs, ProdRun is still
                         ' the original number, so the write goes to that number under the linked
                         ' center.
-                        _coreClient.ProductionRunMaster_Update(_productionRun, mCr)
+                        _coreClient.ProductionRunMaster_Update(_productionRun, updateResponse)
 
-                        If mCr.IsError Then
-                            BigMessageBox.Show("COAT. Error updating database record. ProdRun: " & _productionRun.ProdRun & " MachineID: " & App.Configuration.MachineID & " Err: " & mCr.ErrMsg, "Update Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, CType(0, MessageBoxOptions))
+                        If updateResponse.IsError Then
+                            BigMessageBox.Show("COAT. Error updating database record. ProdRun: " & _productionRun.ProdRun & " MachineID: " & App.Configuration.MachineID & " Err: " & updateResponse.ErrMsg, "Update Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, CType(0, MessageBoxOptions))
                         End If
 
                         ' Restoring both fields leaves the in-memory run describing this station's
@@ -240,68 +240,68 @@ Partial Public Class FrmMain
                     ElseIf (_productionRun.MachineCenter = "+n8Kua/eBL860zPndCDovQ==") Then
                         _productionRun.MachineCenter = "IJf9MW1JpMa5VFlGB1aT3g=="
 
-                        Dim mPrCR As CoreProductionRunMasterResponse
-                        mPrCR = Nothing
+                        Dim linkedRunsResponse As CoreProductionRunMasterResponse
+                        linkedRunsResponse = Nothing
                         Dim savedProdRun As String
                         savedProdRun = _productionRun.ProdRun
-                        _coreClient.ProductionRunMaster_GetByMachineCenterAndMachineID("IJf9MW1JpMa5VFlGB1aT3g==", App.Configuration.MachineID, mPrCR)
+                        _coreClient.ProductionRunMaster_GetByMachineCenterAndMachineID("IJf9MW1JpMa5VFlGB1aT3g==", App.Configuration.MachineID, linkedRunsResponse)
 
-                        If Not mPrCR.IsError AndAlso Not mPrCR.ProductionRunList Is Nothing AndAlso mPrCR.ProductionRunList.Count > 0 Then
-                            If Not mPrCR.ProductionRunList(0).Status = "Closed" Then
-                                _productionRun.ProdRun = mPrCR.ProductionRunList(0).ProdRun
+                        If Not linkedRunsResponse.IsError AndAlso Not linkedRunsResponse.ProductionRunList Is Nothing AndAlso linkedRunsResponse.ProductionRunList.Count > 0 Then
+                            If Not linkedRunsResponse.ProductionRunList(0).Status = "Closed" Then
+                                _productionRun.ProdRun = linkedRunsResponse.ProductionRunList(0).ProdRun
                             Else
 
-                                Dim mpr As New ProductionRunMaster
+                                Dim newRun As New ProductionRunMaster
 
-                                If mPrCR.ProductionRunList Is Nothing OrElse mPrCR.ProductionRunList.Count = 0 Then
-                                    mpr = New ProductionRunMaster With {.ProdRun = "UM001", .MachineID = App.Configuration.MachineID, .MachineCenter = _productionRun.MachineCenter, .StationName = "", .InboundUnits = "", .OutboundUnits = "", .OpenDate = DateTime.Now}
-                                    mpr.CloseDate = Nothing
-                                    mpr.Status = "Active"
-                                    mpr.InputMaterial = 0
-                                    mpr.OutputMaterial = 0
-                                    mpr.SavedInboundUnits = ""
-                                    mpr.SavedOutboundUnits = ""
+                                If linkedRunsResponse.ProductionRunList Is Nothing OrElse linkedRunsResponse.ProductionRunList.Count = 0 Then
+                                    newRun = New ProductionRunMaster With {.ProdRun = "UM001", .MachineID = App.Configuration.MachineID, .MachineCenter = _productionRun.MachineCenter, .StationName = "", .InboundUnits = "", .OutboundUnits = "", .OpenDate = DateTime.Now}
+                                    newRun.CloseDate = Nothing
+                                    newRun.Status = "Active"
+                                    newRun.InputMaterial = 0
+                                    newRun.OutputMaterial = 0
+                                    newRun.SavedInboundUnits = ""
+                                    newRun.SavedOutboundUnits = ""
 
-                                    mpr.MaterialUM = mMachineCenter.InputQuantityUnit
-                                    mpr.ProductSize = ""
+                                    newRun.MaterialUM = mMachineCenter.InputQuantityUnit
+                                    newRun.ProductSize = ""
 
-                                    mpr.TimeStamp = DateTime.Now
+                                    newRun.TimeStamp = DateTime.Now
                                 Else
-                                    Dim prInt As Integer
-                                    prInt = Convert.ToInt32(Regex.Replace(mPrCR.ProductionRunList(0).ProdRun, "[^0-9]", "")) + 1
-                                    mpr = New ProductionRunMaster With {.ProdRun = "UM" & prInt.ToString, .MachineID = App.Configuration.MachineID, .MachineCenter = _productionRun.MachineCenter, .StationName = "", .InboundUnits = "", .OutboundUnits = "", .OpenDate = DateTime.Now}
-                                    mpr.CloseDate = Nothing
-                                    mpr.Status = "Active"
-                                    mpr.InputMaterial = 0
-                                    mpr.OutputMaterial = 0
-                                    mpr.SavedInboundUnits = ""
-                                    mpr.SavedOutboundUnits = ""
+                                    Dim nextRunNumber As Integer
+                                    nextRunNumber = Convert.ToInt32(Regex.Replace(linkedRunsResponse.ProductionRunList(0).ProdRun, "[^0-9]", "")) + 1
+                                    newRun = New ProductionRunMaster With {.ProdRun = "UM" & nextRunNumber.ToString, .MachineID = App.Configuration.MachineID, .MachineCenter = _productionRun.MachineCenter, .StationName = "", .InboundUnits = "", .OutboundUnits = "", .OpenDate = DateTime.Now}
+                                    newRun.CloseDate = Nothing
+                                    newRun.Status = "Active"
+                                    newRun.InputMaterial = 0
+                                    newRun.OutputMaterial = 0
+                                    newRun.SavedInboundUnits = ""
+                                    newRun.SavedOutboundUnits = ""
 
-                                    mpr.MaterialUM = mMachineCenter.InputQuantityUnit
-                                    mpr.ProductSize = ""
+                                    newRun.MaterialUM = mMachineCenter.InputQuantityUnit
+                                    newRun.ProductSize = ""
 
-                                    mpr.TimeStamp = DateTime.Now
+                                    newRun.TimeStamp = DateTime.Now
                                 End If
 
-                                Dim mCR0 As CoreResponse
+                                Dim insertResponse As CoreResponse
 
-                                _coreClient.ProductionRunMaster_Insert(mpr, mCR0)
+                                _coreClient.ProductionRunMaster_Insert(newRun, insertResponse)
 
-                                If mCR0.IsError Then
-                                    BigMessageBox.Show("COAT. Error inserting database record. ProdRun: " & mpr.ProdRun & " MachineID: " & App.Configuration.MachineID & " Err: " & mCR0.ErrMsg, "Insert Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, CType(0, MessageBoxOptions))
+                                If insertResponse.IsError Then
+                                    BigMessageBox.Show("COAT. Error inserting database record. ProdRun: " & newRun.ProdRun & " MachineID: " & App.Configuration.MachineID & " Err: " & insertResponse.ErrMsg, "Insert Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, CType(0, MessageBoxOptions))
                                 Else
-                                    lblProductionRun.Text = "Production Run: " & mpr.ProdRun
+                                    lblProductionRun.Text = "Production Run: " & newRun.ProdRun
                                 End If
 
-                                _productionRun.ProdRun = mpr.ProdRun
+                                _productionRun.ProdRun = newRun.ProdRun
 
                             End If
                         End If
 
-                        _coreClient.ProductionRunMaster_Update(_productionRun, mCr)
+                        _coreClient.ProductionRunMaster_Update(_productionRun, updateResponse)
 
-                        If mCr.IsError Then
-                            BigMessageBox.Show("COAT. Error updating database record. ProdRun: " & _productionRun.ProdRun & " MachineID: " & App.Configuration.MachineID & " Err: " & mCr.ErrMsg, "Update Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, CType(0, MessageBoxOptions))
+                        If updateResponse.IsError Then
+                            BigMessageBox.Show("COAT. Error updating database record. ProdRun: " & _productionRun.ProdRun & " MachineID: " & App.Configuration.MachineID & " Err: " & updateResponse.ErrMsg, "Update Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, CType(0, MessageBoxOptions))
                         End If
 
                         _productionRun.ProdRun = savedProdRun
@@ -361,7 +361,7 @@ Partial Public Class FrmMain
     ''' Adds one tile per scanned inbound unit, with the code at the top and the description in the
     ''' middle.
     ''' </summary>
-    Private Sub AddInboundTile(Bc As String, description As String)
+    Private Sub AddInboundTile(unitNumber As String, description As String)
 
         Try
 
@@ -378,7 +378,7 @@ Partial Public Class FrmMain
 
             Dim tgElementKey As TileItemElement = New TileItemElement()
 
-            tgElementKey.Text = Bc
+            tgElementKey.Text = unitNumber
             tgElementKey.TextAlignment = TileItemContentAlignment.TopCenter
 
             Dim tgElementDescription As New TileItemElement

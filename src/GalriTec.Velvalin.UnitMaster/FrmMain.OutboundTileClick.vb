@@ -332,7 +332,7 @@ Partial Public Class FrmMain
                                 _drawnUnitCosts = New List(Of Decimal)
 
 
-                                Dim OutboundFGDetails As Boolean = False
+                                Dim isIBItem As Boolean = False
 
                                 OutboundUnitCodes.Add(ticketForm.mVelvalinLabel.LabelNum)
                                 ' ItemCode must be at least two characters long. Items ending in
@@ -343,7 +343,7 @@ Partial Public Class FrmMain
                                     InboundUnitCodes.Add(ticketForm.mVelvalinLabel.LabelNum)
 
                                 Else
-                                    OutboundFGDetails = True
+                                    isIBItem = True
 
                                 End If
                                 e.Item.AppearanceItem.Normal.BackColor = Color.DarkGreen
@@ -367,7 +367,7 @@ Partial Public Class FrmMain
                                     Me.TotalDisplayedOutput += CInt(ticketForm.mVelvalinLabel.BF)
                                     lblUMUsed.Text = "Total Output: " + TotalDisplayedOutput.ToString + " " + mMachineCenter.OutputQuantityUnit
 
-                                    ConsumeInboundMaterial(True, ticketForm.mVelvalinLabel.BF, Nothing, OutboundFGDetails)
+                                    ConsumeInboundMaterial(True, ticketForm.mVelvalinLabel.BF, Nothing, isIBItem)
                                 ElseIf mMachineCenter.OutputQuantityUnit = "LF" Or mMachineCenter.OutputQuantityUnit = "TOTAL_LF" Or mMachineCenter.OutputQuantityUnit = DataConstants.QuantityUnit.SHT.ToString Or mMachineCenter.OutputQuantityUnit = DataConstants.QuantityUnit.FT2.ToString Then
                                     If ticketForm.mVelvalinLabel.ItemCode.Substring(ticketForm.mVelvalinLabel.ItemCode.Length - 2) <> "IB" Then
 
@@ -375,7 +375,7 @@ Partial Public Class FrmMain
                                     End If
                                     Me.TotalDisplayedOutput += CInt(ticketForm.mVelvalinLabel.LF)
                                     lblUMUsed.Text = "Total Output: " + TotalDisplayedOutput.ToString + " " + mMachineCenter.OutputQuantityUnit
-                                    ConsumeInboundMaterial(True, ticketForm.mVelvalinLabel.LF, Nothing, OutboundFGDetails)
+                                    ConsumeInboundMaterial(True, ticketForm.mVelvalinLabel.LF, Nothing, isIBItem)
                                 End If
 
                                 ' The IB cost is the plain average of _drawnUnitCosts, and the total
@@ -383,7 +383,7 @@ Partial Public Class FrmMain
                                 ' 2.30 give 2.20, and 400 units give 880. A zero sum leaves the
                                 ' cost at 0. A failed update is only reported, and the click
                                 ' carries on.
-                                If OutboundFGDetails Then
+                                If isIBItem Then
                                     Dim totaloutboundCost As Decimal = 0D
 
                                     For Each unitCost In _drawnUnitCosts

@@ -174,7 +174,7 @@ Partial Public Class FrmMain
     Private Function ConsumeInboundMaterial(ByVal subtract As Boolean,
                                        Optional ByVal updateAmt As Integer = 0,
                                        Optional clickedTile As TileItem = Nothing,
-                                       Optional ByVal updateCore As Boolean = False)
+                                       Optional ByVal isIBItem As Boolean = False)
 
         Try
             If updateAmt > 0 And subtract = True Then
@@ -183,7 +183,7 @@ Partial Public Class FrmMain
                     ' loop.
                     If umitem.UnusedMaterialAmt >= updateAmt Then
                         umitem.UnusedMaterialAmt -= updateAmt
-                        If updateCore Then
+                        If isIBItem Then
                             umitem.TotalMaterialCost = umitem.UMCost * umitem.UnusedMaterialAmt
                             _drawnUnitCosts.Add(umitem.UMCost)
                             TotalInput -= updateAmt
@@ -202,9 +202,9 @@ Partial Public Class FrmMain
                     ElseIf umitem.UnusedMaterialAmt <> 0 Then
                         updateAmt = updateAmt - umitem.UnusedMaterialAmt
                         MaterialAmtLeft -= umitem.UnusedMaterialAmt
-                        If updateCore Then TotalInput -= umitem.UnusedMaterialAmt
+                        If isIBItem Then TotalInput -= umitem.UnusedMaterialAmt
                         umitem.UnusedMaterialAmt = 0
-                        If updateCore Then
+                        If isIBItem Then
                             umitem.TotalMaterialCost = umitem.UMCost * umitem.UnusedMaterialAmt
                             _drawnUnitCosts.Add(umitem.UMCost)
                         End If

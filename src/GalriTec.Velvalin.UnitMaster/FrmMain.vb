@@ -171,7 +171,7 @@ Partial Public Class FrmMain
     Public ReadOnly TEMPLATE_VelvalinLabel As String
     Public ReadOnly TEMPLATE_VelvalinFGLabel As String
 
-    Private _barcodeEngine As RenleTro.Zebra.BarcodeEngine.BarcodeEngine 'Barcode generator
+    Private _barcodeEngine As RenleTro.Zebra.BarcodeEngine.BarcodeEngine 'Barcode scanner engine
     Private _barcodeScanner As RenleTro.Zebra.BarcodeEngine.scanner
     Private _serialConnection As RenleTro.Communications.SerialConnection
 
