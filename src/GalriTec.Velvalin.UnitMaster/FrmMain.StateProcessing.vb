@@ -450,8 +450,8 @@ Partial Public Class FrmMain
                 ' Handlers are attached before Start so that status events raised during startup
                 ' reach the form.
                 AddHandler _printerControl.ConnectionStatusChanged, AddressOf OnPrinterConnectionChanged
-                AddHandler _printerControl.LabelPrinted, AddressOf OnPrinterStatusReported
-                AddHandler _printerControl.PrintQueueEmpty, AddressOf OnPrinterChanged
+                AddHandler _printerControl.LabelPrinted, AddressOf OnLabelPrinted
+                AddHandler _printerControl.PrintQueueEmpty, AddressOf OnPrintQueueEmpty
                 AddHandler _printerControl.StatusChange, AddressOf StatusChanged
 
                 _printerControl.Start()
@@ -469,8 +469,8 @@ Partial Public Class FrmMain
                 ' Handlers are removed first so that no printer callbacks reach the form while it
                 ' shuts down.
                 RemoveHandler _printerControl.ConnectionStatusChanged, AddressOf OnPrinterConnectionChanged
-                RemoveHandler _printerControl.LabelPrinted, AddressOf OnPrinterStatusReported
-                RemoveHandler _printerControl.PrintQueueEmpty, AddressOf OnPrinterChanged
+                RemoveHandler _printerControl.LabelPrinted, AddressOf OnLabelPrinted
+                RemoveHandler _printerControl.PrintQueueEmpty, AddressOf OnPrintQueueEmpty
                 RemoveHandler _printerControl.StatusChange, AddressOf StatusChanged
                 If _printerControl IsNot Nothing Then
                     _printerControl.ShutdownWithWait(2000)

@@ -35,10 +35,10 @@ Partial Public Class FrmMain
         End Try
     End Sub
 
-    Private Sub OnPrinterChanged(printer As PrinterControl)
+    Private Sub OnPrintQueueEmpty(printer As PrinterControl)
     End Sub
 
-    Private Sub OnPrinterStatusReported(printer As PrinterControl, connected As Boolean, message As String)
+    Private Sub OnLabelPrinted(printer As PrinterControl, connected As Boolean, message As String)
     End Sub
 
     Private Sub ProcessScannedUnit(unitNumber As String)
